@@ -1,0 +1,54 @@
+Partial Class GUI
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents pelredex_logo_gui As System.Windows.Forms.PictureBox
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents rclk_ChartFormatting As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents rclk_axes_properties As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents rclk_x_axis_in_wavelength As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents rclk_x_axis_in_pixels As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents rclk_chart_title As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents right_click_graph As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents ToolsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ChangeSpectrometerSettings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_ShowProperties As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_EditProperties As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BackupAndRestoreToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BackupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RestoreToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CalculationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbar_gauss As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbar_GDC As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents toolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents PrintToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents toolStripSeparator As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents HelpToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tbar_connect As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbar_disconnect As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tbar_dark As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbar_reference As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbar_sample As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbar_irradiance As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tbar_absorbance As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbar_transmission As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tbar_snr As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbar_sd As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tbar_temp_control As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SpectrometerSearchToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents USBToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents USBAndSerialToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents gb_dev_parameters_extended As System.Windows.Forms.GroupBox
+    Friend WithEvents rb_none_master As System.Windows.Forms.RadioButton
+    Friend WithEvents rb_nir_master As System.Windows.Forms.RadioButton
+End Class

@@ -1,0 +1,50 @@
+Partial Class GUI
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mbar_diagram As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AxesPropertiesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DataSeriesPropertiesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditGraphTitleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents XaxisToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PixelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WavelengthToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AutocolorModeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OnToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OffToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbar_chart_title As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbar_pix As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbar_wavelength As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbar_data_series_properties As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CopyToClipboardToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents bgwrk_reference As System.ComponentModel.BackgroundWorker
+    Friend WithEvents bgwrk_sample As System.ComponentModel.BackgroundWorker
+    Friend WithEvents bgwrk_irradiance As System.ComponentModel.BackgroundWorker
+    Public WithEvents Chart1 As System.Windows.Forms.DataVisualization.Charting.Chart
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tbar_data_log As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolsToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbar_console As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tb_temperature_result As System.Windows.Forms.TextBox
+    Friend WithEvents SaveAsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents rclk_save_as_image As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents rclk_SaveAsExcel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents rclk_SaveAsText As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tb_receive_bytes As System.Windows.Forms.TextBox
+    Friend WithEvents mbar_measurement As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_dark As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_reference As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_sample As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_snr As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_noise As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_irradiance As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_file As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_print As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_save As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_save_image As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_save_text As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_save_excel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SpectrometerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_connect As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_disconnect As System.Windows.Forms.ToolStripMenuItem
+End Class

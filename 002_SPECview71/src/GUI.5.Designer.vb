@@ -1,0 +1,51 @@
+Partial Class GUI
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mbar_settings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbar_curve_fit_settings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbar_lagrange_settings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbar_MOA_settings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbar_gdc_settings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbar_data_transfer_settings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbar_pooling_delay As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_scan_delay As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_performance_settings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_sensor_settings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_datalog As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ClearToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_always As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_all As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_last As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mbar_selection As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PeakDetectionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents peak_on As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents peak_off As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SettingsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbar_continuous_settings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tbar_1_diff As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbar_2_diff As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tbar_diff_settings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SC30SettingsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tbar_cutoff_wavelength As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SC30TSettingsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents clb_curvefitting As System.Windows.Forms.CheckedListBox
+    Friend WithEvents SampleRawSignalToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SC30T_A2Label As System.Windows.Forms.Label
+    Friend WithEvents A2TextBox As System.Windows.Forms.TextBox
+    Friend WithEvents SC30TGroupBox As System.Windows.Forms.GroupBox
+    Friend WithEvents SplitGraphToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents View2ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents tb_waittime As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents gp_LED_BASkit As System.Windows.Forms.GroupBox
+    Friend WithEvents LEDLabel As System.Windows.Forms.Label
+    Friend WithEvents baskit_ON_CheckBox As System.Windows.Forms.CheckBox
+    Friend WithEvents ReadFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BASkitCrossOverTB As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Labelms_blue As System.Windows.Forms.Label
+    Friend WithEvents tb_integratTime_blue As System.Windows.Forms.TextBox
+    Friend WithEvents LabelIntegrat_blue As System.Windows.Forms.Label
+End Class
