@@ -59,7 +59,7 @@ Public Class COM_port : Implements hardware_interface, IDisposable
         End Set
     End Property
 
-    Property COM_Pooling_delay As Integer
+    Property COM_Pooling_delay As Integer Implements hardware_interface.COM_Pooling_delay
         Set(value As Integer)
             _COM_pooling_delay = value
         End Set
@@ -469,7 +469,7 @@ Public Class COM_port : Implements hardware_interface, IDisposable
     ''' <summary>
     ''' Returns "" when the name does not match or the port is closed.
     ''' </summary>
-    Public Function get_spectrometer_serial_no(ByVal device_id As String) As String
+    Public Function get_spectrometer_serial_no(ByVal device_id As String) As String Implements hardware_interface.get_spectrometer_serial_no
         Dim temp_spectrometer_serial_number As String = ""
         If _spectrometer_serial_port.PortName = device_id Then
             get_spectrometer_serial_number(temp_spectrometer_serial_number, _spectrometer_serial_port)

@@ -95,9 +95,9 @@ Partial Public Class GUI
         If bool_simple_mode = True Then
             ' MOA plots y_axis_plot_temp_transmission against the unfiltered pixel and wavelength
             ' buffers.
-            SimplePlot(series_name, instance_common_spectrometer.x_axis_pixel_buffer, instance_common_spectrometer.y_axis_plot_temp_transmission, instance_common_spectrometer.x_axis_wavelength_buffer, instance_common_spectrometer.y_axis_plot_temp_transmission, filtering_active:=True)
+            SimplePlot(series_name, instance_common_spectrometer.x_axis_pixel_buffer, instance_common_spectrometer.y_axis_plot_temp_transmission, instance_common_spectrometer.x_axis_wavelength_buffer, instance_common_spectrometer.y_axis_plot_temp_transmission, hasPix:=True)
         ElseIf bool_extended_mode = True Then
-            ExtendedViewPlotVISNIR(series_name, instance_uv_vis_spectrometer.x_axis_pixel_buffer, instance_uv_vis_spectrometer.y_axis_plot_temp_transmission, instance_nir_spectrometer.x_axis_pixel_buffer, instance_nir_spectrometer.y_axis_plot_temp_transmission, instance_uv_vis_spectrometer.x_axis_wavelength_buffer, instance_uv_vis_spectrometer.y_axis_plot_temp_transmission, instance_nir_spectrometer.x_axis_wavelength_buffer, instance_nir_spectrometer.y_axis_plot_temp_transmission, filtering_active:=True)
+            ExtendedViewPlotVISNIR(series_name, instance_uv_vis_spectrometer.x_axis_pixel_buffer, instance_uv_vis_spectrometer.y_axis_plot_temp_transmission, instance_nir_spectrometer.x_axis_pixel_buffer, instance_nir_spectrometer.y_axis_plot_temp_transmission, instance_uv_vis_spectrometer.x_axis_wavelength_buffer, instance_uv_vis_spectrometer.y_axis_plot_temp_transmission, instance_nir_spectrometer.x_axis_wavelength_buffer, instance_nir_spectrometer.y_axis_plot_temp_transmission, hasPix:=True)
         End If
     End Sub
 
@@ -105,11 +105,11 @@ Partial Public Class GUI
         If bool_simple_mode = True Then
 
             ' Simple mode pairs the spline output with the filtered pixel and wavelength buffers.
-            SimplePlot(series_name, instance_common_spectrometer.x_axis_pixel_buffer_filtered, instance_common_spectrometer.transmission_output_with_spline, instance_common_spectrometer.x_axis_wavelength_buffer_filtered, instance_common_spectrometer.transmission_output_with_spline, filtering_active:=True)
+            SimplePlot(series_name, instance_common_spectrometer.x_axis_pixel_buffer_filtered, instance_common_spectrometer.transmission_output_with_spline, instance_common_spectrometer.x_axis_wavelength_buffer_filtered, instance_common_spectrometer.transmission_output_with_spline, hasPix:=True)
         ElseIf bool_extended_mode = True Then
             ' In extended mode the pixel axes are the unfiltered buffers, while the wavelength
             ' axes are the filtered ones.
-            ExtendedViewPlotVISNIR(series_name, instance_uv_vis_spectrometer.x_axis_pixel_buffer, instance_uv_vis_spectrometer.transmission_output_with_spline, instance_nir_spectrometer.x_axis_pixel_buffer, instance_nir_spectrometer.transmission_output_with_spline, instance_uv_vis_spectrometer.x_axis_wavelength_buffer_filtered, instance_uv_vis_spectrometer.transmission_output_with_spline, instance_nir_spectrometer.x_axis_wavelength_buffer_filtered, instance_nir_spectrometer.transmission_output_with_spline, filtering_active:=True)
+            ExtendedViewPlotVISNIR(series_name, instance_uv_vis_spectrometer.x_axis_pixel_buffer, instance_uv_vis_spectrometer.transmission_output_with_spline, instance_nir_spectrometer.x_axis_pixel_buffer, instance_nir_spectrometer.transmission_output_with_spline, instance_uv_vis_spectrometer.x_axis_wavelength_buffer_filtered, instance_uv_vis_spectrometer.transmission_output_with_spline, instance_nir_spectrometer.x_axis_wavelength_buffer_filtered, instance_nir_spectrometer.transmission_output_with_spline, hasPix:=True)
         End If
     End Sub
 
@@ -203,9 +203,9 @@ Partial Public Class GUI
         If bool_simple_mode = True Then
             ' Lagrange plots y_axis_plot_temp_absorbance against the filtered buffers of the same
             ' instrument.
-            SimplePlot(series_name, instance_common_spectrometer.x_axis_pixel_buffer_filtered, instance_common_spectrometer.y_axis_plot_temp_absorbance, instance_common_spectrometer.x_axis_wavelength_buffer_filtered, instance_common_spectrometer.y_axis_plot_temp_absorbance, filtering_active:=True)
+            SimplePlot(series_name, instance_common_spectrometer.x_axis_pixel_buffer_filtered, instance_common_spectrometer.y_axis_plot_temp_absorbance, instance_common_spectrometer.x_axis_wavelength_buffer_filtered, instance_common_spectrometer.y_axis_plot_temp_absorbance, hasPix:=True)
         ElseIf bool_extended_mode = True Then
-            ExtendedViewPlotVISNIR(series_name, instance_uv_vis_spectrometer.x_axis_pixel_buffer_filtered, instance_uv_vis_spectrometer.y_axis_plot_temp_absorbance, instance_nir_spectrometer.x_axis_pixel_buffer_filtered, instance_nir_spectrometer.y_axis_plot_temp_absorbance, instance_uv_vis_spectrometer.x_axis_wavelength_buffer_filtered, instance_uv_vis_spectrometer.y_axis_plot_temp_absorbance, instance_nir_spectrometer.x_axis_wavelength_buffer_filtered, instance_nir_spectrometer.y_axis_plot_temp_absorbance, filtering_active:=True)
+            ExtendedViewPlotVISNIR(series_name, instance_uv_vis_spectrometer.x_axis_pixel_buffer_filtered, instance_uv_vis_spectrometer.y_axis_plot_temp_absorbance, instance_nir_spectrometer.x_axis_pixel_buffer_filtered, instance_nir_spectrometer.y_axis_plot_temp_absorbance, instance_uv_vis_spectrometer.x_axis_wavelength_buffer_filtered, instance_uv_vis_spectrometer.y_axis_plot_temp_absorbance, instance_nir_spectrometer.x_axis_wavelength_buffer_filtered, instance_nir_spectrometer.y_axis_plot_temp_absorbance, hasPix:=True)
         End If
     End Sub
 

@@ -25,12 +25,12 @@ Partial Public Class GUI
     ''' here, unlike the single name in deleg_zed_plot_data.
     ''' </summary>
     Delegate Sub deleg_zed_plot_data2(ByRef x_vis_value As Double(), ByRef y_vis_value As Double(), ByRef x_nir_value As Double(), ByRef y_nir_value As Double(), ByVal addString As String, ByRef series_name() As String)
-    Friend Delegate Sub device_parameter_changeEventHandler()
-    Friend Delegate Sub event_close_status_of_operationEventHandler()
-    Friend Delegate Sub event_reset_status_barEventHandler()
-    Friend Delegate Sub event_show_status_of_operationEventHandler(ByVal txt As String)
-    Friend Delegate Sub event_update_status_barEventHandler(ByVal txt As String)
-    Friend Delegate Sub measurement_parameter_changeEventHandler()
+    Public Delegate Sub device_parameter_changeEventHandler()
+    Public Delegate Sub event_close_status_of_operationEventHandler()
+    Public Delegate Sub event_reset_status_barEventHandler()
+    Public Delegate Sub event_show_status_of_operationEventHandler(ByVal txt As String)
+    Public Delegate Sub event_update_status_barEventHandler(ByVal txt As String)
+    Public Delegate Sub measurement_parameter_changeEventHandler()
 
 
 End Class

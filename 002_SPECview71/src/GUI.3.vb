@@ -315,10 +315,10 @@ Partial Public Class GUI
             ZED_X_axis_default_title()
             ZED_X_axis_default_label()
             If bool_simple_mode = True Then
-                set_chart_range(instance_common_spectrometer)
+                Zed_graph_module.set_chart_range(instance_common_spectrometer)
                 zg1.Invalidate()
             ElseIf bool_extended_mode = True Then
-                set_chart_range(instance_uv_vis_spectrometer, instance_nir_spectrometer)
+                Zed_graph_module.set_chart_range(instance_uv_vis_spectrometer, instance_nir_spectrometer)
                 zg1.Invalidate()
             End If
 
@@ -335,10 +335,10 @@ Partial Public Class GUI
             ZED_X_axis_default_title()
             ZED_X_axis_default_label()
             If bool_simple_mode = True Then
-                set_chart_range(instance_common_spectrometer)
+                Zed_graph_module.set_chart_range(instance_common_spectrometer)
                 zg1.Invalidate()
             ElseIf bool_extended_mode = True Then
-                set_chart_range(instance_uv_vis_spectrometer, instance_nir_spectrometer)
+                Zed_graph_module.set_chart_range(instance_uv_vis_spectrometer, instance_nir_spectrometer)
                 zg1.Invalidate()
             End If
         End If

@@ -355,9 +355,9 @@ Partial Public Class GUI
         ZED_X_axis_default_title()
         ZED_X_axis_default_label()
         If bool_simple_mode = True Then
-            set_chart_range(instance_common_spectrometer)
+            Zed_graph_module.set_chart_range(instance_common_spectrometer)
         ElseIf bool_extended_mode = True Then
-            set_chart_range(instance_uv_vis_spectrometer, instance_nir_spectrometer)
+            Zed_graph_module.set_chart_range(instance_uv_vis_spectrometer, instance_nir_spectrometer)
         End If
         If chb_continuous_mode.CheckState = CheckState.Unchecked Then
             ' Cancellation is only requested here. A worker may still be running when the curves

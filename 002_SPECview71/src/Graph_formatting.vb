@@ -175,9 +175,9 @@ Public Class graph_formatting
         If bool_auto_x_axis_range = True Then
             ' If neither simple nor extended mode is set, the X range is left as it was.
             If GUI.bool_simple_mode = True Then
-                set_chart_range(GUI.instance_common_spectrometer)
+                Mschart.set_chart_range(GUI.instance_common_spectrometer)
             ElseIf GUI.bool_extended_mode = True Then
-                set_chart_range(GUI.instance_uv_vis_spectrometer, GUI.instance_nir_spectrometer)
+                Mschart.set_chart_range(GUI.instance_uv_vis_spectrometer, GUI.instance_nir_spectrometer)
             End If
         Else
             ' These conversions read the same text that check_valid_values already accepted. Both

@@ -142,7 +142,7 @@ Public Class SDCM2
         End Get
     End Property
 
-    ReadOnly Property default_pixel_count() As Integer
+    ReadOnly Property default_pixel_count() As Integer Implements firmware_interface.default_pixel_count
         Get
             Return 256
         End Get
@@ -151,7 +151,7 @@ Public Class SDCM2
     ''' <summary>
     ''' Returns const_max_average_scans, 500. Changing that constant changes this default too.
     ''' </summary>
-    ReadOnly Property default_scan_delay() As Integer
+    ReadOnly Property default_scan_delay() As Integer Implements firmware_interface.default_scan_delay
         Get
             Return const_max_average_scans
         End Get
@@ -624,7 +624,7 @@ Public Class SDCM2
 
     End Function
 
-    Public Function get_SC30_output_length(ByRef device As spectrometer_communication) As String
+    Public Function get_SC30_output_length(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_SC30_output_length
         ' no command for this function 
     End Function
 
@@ -1100,7 +1100,7 @@ Public Class SDCM2
     ''' </summary>
     Public Sub process_comment_line(ByRef comment_data As String, _
                                     ByRef comment_line_par_group As string_struct_spectrometer_comment, _
-                                    ByRef comment_line_formatted_par_group As struct_spectrometer_comment)
+                                    ByRef comment_line_formatted_par_group As struct_spectrometer_comment) Implements firmware_interface.process_comment_line
         ' The default block contains "SYSTEM", so this recursive call returns after one level.
         If Not comment_data.Contains("SYSTEM") Then
             MsgBox("Device memory is collapsed. For reliable operation please contact us at info@pelredex.example", MsgBoxStyle.MsgBoxHelp, "Memory collapsed -> Module: Firmware_commands")

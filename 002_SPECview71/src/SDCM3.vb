@@ -97,7 +97,7 @@ Public Class SDCM3
     Private _expected_data As Integer
     Private _cmd_list As command_list_group
 
-    Public ReadOnly Property commands_list() As command_list_group
+    Public ReadOnly Property commands_list() As command_list_group Implements firmware_interface.commands_list
         Get
             Return _cmd_list
         End Get
@@ -106,13 +106,13 @@ Public Class SDCM3
     ''' <summary>
     ''' 256 matches the pixel count in op_pixel_count.
     ''' </summary>
-    Public ReadOnly Property default_pixel_count() As Integer
+    Public ReadOnly Property default_pixel_count() As Integer Implements firmware_interface.default_pixel_count
         Get
             Return 256
         End Get
     End Property
 
-    Public ReadOnly Property default_scan_delay() As Integer
+    Public ReadOnly Property default_scan_delay() As Integer Implements firmware_interface.default_scan_delay
         Get
             Return const_max_average_scans
         End Get
@@ -269,7 +269,7 @@ Public Class SDCM3
     Dim temp_arr() As String = {}
     Dim temp_by() As Byte = {}
 
-    Public Function BASkitrecognized(ByRef device As spectrometer_communication) As Boolean
+    Public Function BASkitrecognized(ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.BASkitrecognized
         'Not used. because of new comment line structure!!!!
     End Function
 
@@ -277,15 +277,15 @@ Public Class SDCM3
     ''' Empty bodies in this class return the type default: False for Boolean and Nothing for String
     ''' or arrays.
     ''' </summary>
-    Public Function toggleLamp(ByRef device As spectrometer_communication, ByVal setHigh As Boolean) As Boolean
+    Public Function toggleLamp(ByRef device As spectrometer_communication, ByVal setHigh As Boolean) As Boolean Implements firmware_interface.toggleLamp
 
     End Function
 
-    Public Function initReset(ByRef device As spectrometer_communication, ByVal setHigh As Boolean) As Boolean
+    Public Function initReset(ByRef device As spectrometer_communication, ByVal setHigh As Boolean) As Boolean Implements firmware_interface.initReset
 
     End Function
 
-    Public Function doReset(ByRef device As spectrometer_communication) As Boolean
+    Public Function doReset(ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.doReset
 
     End Function
 
@@ -293,7 +293,7 @@ Public Class SDCM3
     ''' This always asks the device, with no cache file or fallback. It passes 1024 as the expected
     ''' byte count and strips the length header.
     ''' </summary>
-    Public Function get_1KB_comment_without_formatting(ByRef device As spectrometer_communication) As String
+    Public Function get_1KB_comment_without_formatting(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_1KB_comment_without_formatting
         device.hardware_interface.send_data(_cmd_list.get_1KB_comment.command)
         ' Thread.Sleep takes whole milliseconds, so this Double is rounded, e.g. 0.95 becomes 1.
         ' At data rates in the millions a short command rounds to 0, and the wait then rests on
@@ -732,19 +732,19 @@ Public Class SDCM3
         Return CStr(Process_output_string2(temp, "Get Image sensor type"))
     End Function
 
-    Public Function get_integration_time(ByRef device As spectrometer_communication) As String
+    Public Function get_integration_time(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_integration_time
 
     End Function
 
-    Public Function get_measurement_output_format(ByRef device As spectrometer_communication) As String
+    Public Function get_measurement_output_format(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_measurement_output_format
 
     End Function
 
-    Public Function get_P_factor(ByRef device As spectrometer_communication) As String
+    Public Function get_P_factor(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_P_factor
 
     End Function
 
-    Public Function get_pixel_count(ByRef device As spectrometer_communication) As String
+    Public Function get_pixel_count(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_pixel_count
 
         device.hardware_interface.send_data(_cmd_list.get_cmd_pixel_count.command)
         Threading.Thread.Sleep(((_cmd_list.get_cmd_pixel_count.command.Length) * no_of_bits_per_byte / device.hardware_interface.data_rate) * 1000)
@@ -793,7 +793,7 @@ Public Class SDCM3
         Return temp
     End Function
 
-    Public Function get_reference_temperature(ByRef device As spectrometer_communication) As String
+    Public Function get_reference_temperature(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_reference_temperature
 
     End Function
 
@@ -841,7 +841,7 @@ Public Class SDCM3
 
     End Function
 
-    Public Function get_SC30_output_length(ByRef device As spectrometer_communication) As String
+    Public Function get_SC30_output_length(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_SC30_output_length
 
     End Function
 
@@ -874,11 +874,11 @@ Public Class SDCM3
         Return temp
     End Function
 
-    Public Function get_TEC_on_off(ByRef device As spectrometer_communication) As String
+    Public Function get_TEC_on_off(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_TEC_on_off
 
     End Function
 
-    Public Function get_temperature_offset(ByRef device As spectrometer_communication) As String
+    Public Function get_temperature_offset(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_temperature_offset
 
     End Function
 #End Region
@@ -1020,19 +1020,19 @@ Public Class SDCM3
     End Function
 
 
-    Public Function set_integration_time(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_integration_time(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_integration_time
 
     End Function
 
-    Public Function set_measurement_output_format(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_measurement_output_format(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_measurement_output_format
 
     End Function
 
-    Public Function set_P_factor(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_P_factor(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_P_factor
 
     End Function
 
-    Public Function set_pixel_count(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_pixel_count(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_pixel_count
 
     End Function
 
@@ -1113,7 +1113,7 @@ Public Class SDCM3
         End If
     End Function
 
-    Public Function set_reference_temperature(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_reference_temperature(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_reference_temperature
 
     End Function
 
@@ -1220,11 +1220,11 @@ Public Class SDCM3
         Return False
     End Function
 
-    Public Function set_TEC_on_off(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_TEC_on_off(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_TEC_on_off
 
     End Function
 
-    Public Function set_temperature_offset(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_temperature_offset(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_temperature_offset
 
     End Function
 

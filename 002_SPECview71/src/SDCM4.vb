@@ -375,7 +375,7 @@ Public Class SDCM4
     ''' </summary>
     ''' <param name="device">spectrometer_communication class</param>
     ''' <returns> True if BAS kit with right device number found, false otherwise</returns>
-    Public Function BASkitrecognized(ByRef device As spectrometer_communication) As Boolean
+    Public Function BASkitrecognized(ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.BASkitrecognized
         ' Waits for up to 1024 bytes. The kit counts as recognized when "317" appears anywhere in
         ' the reply.
         device.hardware_interface.send_data(_cmd_list.get_spectrometer_device_number.command)
@@ -401,7 +401,7 @@ Public Class SDCM4
     ''' <param name="device">reference</param>
     ''' <param name="setHigh">setHigh:=true sets high</param>
     ''' <returns>return true all the time!</returns>
-    Function toggleLamp(ByRef device As spectrometer_communication, ByVal setHigh As Boolean) As Boolean
+    Function toggleLamp(ByRef device As spectrometer_communication, ByVal setHigh As Boolean) As Boolean Implements firmware_interface.toggleLamp
         ' Sends "*para:LAMPP:1" or "*para:LAMPP:0" and reads no reply, so the result is always
         ' True.
         If (setHigh) Then
@@ -419,7 +419,7 @@ Public Class SDCM4
     ''' <param name="device">reference communication device</param>
     ''' <param name="setHigh">initializes the output level for the high/low transition</param>
     ''' <returns>true all the time</returns>
-    Function initReset(ByRef device As spectrometer_communication, ByVal setHigh As Boolean) As Boolean
+    Function initReset(ByRef device As spectrometer_communication, ByVal setHigh As Boolean) As Boolean Implements firmware_interface.initReset
         ' Sends the GPIO 7 configuration, then the starting level. No reply is read.
         device.hardware_interface.send_data("*para:GPIO 7 0 0")
         If (setHigh = False) Then
@@ -430,7 +430,7 @@ Public Class SDCM4
         Return True
     End Function
 
-    Function doReset(ByRef device As spectrometer_communication) As Boolean
+    Function doReset(ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.doReset
         ' Drives GPIO 7 high for 100 ms, then low. The pin ends low whatever level initReset set.
         device.hardware_interface.send_data("*contr:GPIO 7 1")
         Threading.Thread.Sleep(100)
@@ -443,7 +443,7 @@ Public Class SDCM4
     ''' Returns the stored comment with its block header removed and no parsing. Local files and the
     ''' default lines play no part here.
     ''' </summary>
-    Public Function get_1KB_comment_without_formatting(ByRef device As spectrometer_communication) As String
+    Public Function get_1KB_comment_without_formatting(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_1KB_comment_without_formatting
         device.hardware_interface.send_data(_cmd_list.get_1KB_comment.command)
         Threading.Thread.Sleep(_cmd_list.get_1KB_comment.command.Length * no_of_bits_per_byte / device.hardware_interface.data_rate * 1000)
 
@@ -454,7 +454,7 @@ Public Class SDCM4
         get_1KB_comment_without_formatting = temp
     End Function
 
-    Public Sub get_1KB_comment(ByRef device As spectrometer_communication, ByRef comment_line_par_group As string_struct_spectrometer_comment, ByRef comment_line_formatted_par_group As struct_spectrometer_comment, ByRef file_location As String)
+    Public Sub get_1KB_comment(ByRef device As spectrometer_communication, ByRef comment_line_par_group As string_struct_spectrometer_comment, ByRef comment_line_formatted_par_group As struct_spectrometer_comment, ByRef file_location As String) Implements firmware_interface.get_1KB_comment
 
         ' A local file at file_location takes priority over the device. The device is asked only
         ' when its catalogue lists a comment file.
@@ -490,7 +490,7 @@ Public Class SDCM4
         End If
     End Sub
 
-    Public Function get_adc_gain(ByRef device As spectrometer_communication) As String
+    Public Function get_adc_gain(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_adc_gain
         device.hardware_interface.send_data(_cmd_list.get_cmd_adc_gain.command)
         Threading.Thread.Sleep(_cmd_list.get_cmd_adc_gain.command.Length * no_of_bits_per_byte / device.hardware_interface.data_rate * 1000)
 
@@ -502,7 +502,7 @@ Public Class SDCM4
         Return temp
     End Function
 
-    Public Function get_adc_offset_voltage(ByRef device As spectrometer_communication) As String
+    Public Function get_adc_offset_voltage(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_adc_offset_voltage
 
 
         device.hardware_interface.send_data(_cmd_list.get_cmd_adc_offset_voltage.command)
@@ -517,7 +517,7 @@ Public Class SDCM4
 
     End Function
 
-    Public Function get_adc_resolution(ByRef device As spectrometer_communication) As String
+    Public Function get_adc_resolution(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_adc_resolution
         device.hardware_interface.send_data(_cmd_list.get_cmd_adc_resolution.command)
         Threading.Thread.Sleep(_cmd_list.get_cmd_adc_resolution.command.Length * no_of_bits_per_byte / device.hardware_interface.data_rate * 1000)
 
@@ -529,15 +529,15 @@ Public Class SDCM4
         Return temp
     End Function
 
-    Public Function get_adc_sleep(ByRef device As spectrometer_communication) As String
+    Public Function get_adc_sleep(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_adc_sleep
 
     End Function
 
-    Public Function get_adc_type(ByRef device As spectrometer_communication) As String
+    Public Function get_adc_type(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_adc_type
 
     End Function
 
-    Public Function get_adc_voltage_range(ByRef device As spectrometer_communication) As String
+    Public Function get_adc_voltage_range(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_adc_voltage_range
         device.hardware_interface.send_data(_cmd_list.get_cmd_adc_voltage_range.command)
         Threading.Thread.Sleep(_cmd_list.get_cmd_adc_voltage_range.command.Length * no_of_bits_per_byte / device.hardware_interface.data_rate * 1000)
 
@@ -559,15 +559,15 @@ Public Class SDCM4
 
     End Function
 
-    Public Function get_average_scans(ByRef device As spectrometer_communication) As String
+    Public Function get_average_scans(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_average_scans
 
     End Function
 
-    Public Function get_D_factor(ByRef device As spectrometer_communication) As String
+    Public Function get_D_factor(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_D_factor
 
     End Function
 
-    Public Function get_electronic_serial_number(ByRef device As spectrometer_communication) As String
+    Public Function get_electronic_serial_number(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_electronic_serial_number
         device.hardware_interface.send_data(_cmd_list.electronic_serial_no.command)
         Threading.Thread.Sleep(_cmd_list.electronic_serial_no.command.Length * no_of_bits_per_byte / device.hardware_interface.data_rate * 1000)
 
@@ -580,7 +580,7 @@ Public Class SDCM4
 
     End Function
 
-    Public Function get_electronic_type(ByRef device As spectrometer_communication) As String
+    Public Function get_electronic_type(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_electronic_type
         device.hardware_interface.send_data(_cmd_list.electronic_type_version.command)
         Threading.Thread.Sleep(_cmd_list.electronic_type_version.command.Length * no_of_bits_per_byte / device.hardware_interface.data_rate * 1000)
 
@@ -590,7 +590,7 @@ Public Class SDCM4
         Return device.hardware_interface.receive_data()
     End Function
 
-    Public Function get_fast_scan_interval(ByRef device As spectrometer_communication) As String
+    Public Function get_fast_scan_interval(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_fast_scan_interval
 
         device.hardware_interface.send_data(_cmd_list.get_cmd_fast_scan.command)
         Threading.Thread.Sleep(_cmd_list.get_cmd_fast_scan.command.Length * no_of_bits_per_byte / device.hardware_interface.data_rate * 1000)
@@ -604,19 +604,19 @@ Public Class SDCM4
 
     End Function
 
-    Public Function get_fault_pixels(ByRef device As spectrometer_communication) As String()
+    Public Function get_fault_pixels(ByRef device As spectrometer_communication) As String() Implements firmware_interface.get_fault_pixels
         Return Nothing
     End Function
 
-    Public Function get_firmware_version(ByRef device As spectrometer_communication) As String
+    Public Function get_firmware_version(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_firmware_version
 
     End Function
 
-    Public Function get_I_factor(ByRef device As spectrometer_communication) As String
+    Public Function get_I_factor(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_I_factor
 
     End Function
 
-    Public Function get_imagesensor_gain(ByRef device As spectrometer_communication) As String
+    Public Function get_imagesensor_gain(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_imagesensor_gain
 
 
         device.hardware_interface.send_data(_cmd_list.get_cmd_imagesensor_gain.command)
@@ -639,7 +639,7 @@ Public Class SDCM4
 
     End Function
 
-    Public Function get_image_sensor_type(ByRef device As spectrometer_communication) As String
+    Public Function get_image_sensor_type(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_image_sensor_type
 
         device.hardware_interface.send_data(_cmd_list.get_cmd_imagesensor_type.command)
         Threading.Thread.Sleep(_cmd_list.get_cmd_imagesensor_type.command.Length * no_of_bits_per_byte / device.hardware_interface.data_rate * 1000)
@@ -654,19 +654,19 @@ Public Class SDCM4
 
     End Function
 
-    Public Function get_integration_time(ByRef device As spectrometer_communication) As String
+    Public Function get_integration_time(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_integration_time
 
     End Function
 
-    Public Function get_measurement_output_format(ByRef device As spectrometer_communication) As String
+    Public Function get_measurement_output_format(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_measurement_output_format
 
     End Function
 
-    Public Function get_P_factor(ByRef device As spectrometer_communication) As String
+    Public Function get_P_factor(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_P_factor
 
     End Function
 
-    Public Function get_pixel_count(ByRef device As spectrometer_communication) As String
+    Public Function get_pixel_count(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_pixel_count
 
 
         device.hardware_interface.send_data(_cmd_list.get_cmd_pixel_count.command)
@@ -679,7 +679,7 @@ Public Class SDCM4
         Return temp
 
     End Function
-    Public Function get_polyfit_0(ByRef device As spectrometer_communication) As String
+    Public Function get_polyfit_0(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_polyfit_0
 
         device.hardware_interface.send_data(_cmd_list.get_cmd_polyfit_0.command)
         Threading.Thread.Sleep(_cmd_list.get_cmd_polyfit_0.command.Length * no_of_bits_per_byte / device.hardware_interface.data_rate * 1000)
@@ -692,7 +692,7 @@ Public Class SDCM4
         Return temp
     End Function
 
-    Public Function get_polyfit_1(ByRef device As spectrometer_communication) As String
+    Public Function get_polyfit_1(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_polyfit_1
 
         device.hardware_interface.send_data(_cmd_list.get_cmd_polyfit_1.command)
         Threading.Thread.Sleep(_cmd_list.get_cmd_polyfit_1.command.Length * no_of_bits_per_byte / device.hardware_interface.data_rate * 1000)
@@ -705,7 +705,7 @@ Public Class SDCM4
         Return temp
     End Function
 
-    Public Function get_polyfit_2(ByRef device As spectrometer_communication) As String
+    Public Function get_polyfit_2(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_polyfit_2
 
         device.hardware_interface.send_data(_cmd_list.get_cmd_polyfit_2.command)
         Threading.Thread.Sleep(_cmd_list.get_cmd_polyfit_2.command.Length * no_of_bits_per_byte / device.hardware_interface.data_rate * 1000)
@@ -718,7 +718,7 @@ Public Class SDCM4
         Return temp
     End Function
 
-    Public Function get_polyfit_3(ByRef device As spectrometer_communication) As String
+    Public Function get_polyfit_3(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_polyfit_3
 
         device.hardware_interface.send_data(_cmd_list.get_cmd_polyfit_3.command)
         Threading.Thread.Sleep(_cmd_list.get_cmd_polyfit_3.command.Length * no_of_bits_per_byte / device.hardware_interface.data_rate * 1000)
@@ -731,7 +731,7 @@ Public Class SDCM4
         Return temp
     End Function
 
-    Public Function get_polyfit_4(ByRef device As spectrometer_communication) As String
+    Public Function get_polyfit_4(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_polyfit_4
 
         device.hardware_interface.send_data(_cmd_list.get_cmd_polyfit_4.command)
         Threading.Thread.Sleep(_cmd_list.get_cmd_polyfit_4.command.Length * no_of_bits_per_byte / device.hardware_interface.data_rate * 1000)
@@ -745,15 +745,15 @@ Public Class SDCM4
     End Function
 
 
-    Public Function get_reference_temperature(ByRef device As spectrometer_communication) As String
+    Public Function get_reference_temperature(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_reference_temperature
 
     End Function
 
-    Public Function get_SC30_column_width(ByRef device As spectrometer_communication) As String
+    Public Function get_SC30_column_width(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_SC30_column_width
 
     End Function
 
-    Public Function get_SC30_correction_factor(ByRef device As spectrometer_communication) As String
+    Public Function get_SC30_correction_factor(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_SC30_correction_factor
 
     End Function
 
@@ -762,7 +762,7 @@ Public Class SDCM4
     ''' each block header and joins the blocks in index order. end_count is not changed although it
     ''' is passed ByRef.
     ''' </summary>
-    Public Function get_SC30_dataset(ByRef device As spectrometer_communication, ByRef end_count As Integer) As String
+    Public Function get_SC30_dataset(ByRef device As spectrometer_communication, ByRef end_count As Integer) As String Implements firmware_interface.get_SC30_dataset
 
         Dim input_str(-1) As String
         ReDim input_str(0 To end_count)
@@ -795,31 +795,31 @@ Public Class SDCM4
 
     End Function
 
-    Public Function get_SC30_end_wavelength(ByRef device As spectrometer_communication) As String
+    Public Function get_SC30_end_wavelength(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_SC30_end_wavelength
 
     End Function
 
-    Public Function get_SC30_iteration_count(ByRef device As spectrometer_communication) As String
+    Public Function get_SC30_iteration_count(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_SC30_iteration_count
 
     End Function
 
-    Public Function get_SC30_output_length(ByRef device As spectrometer_communication) As String
+    Public Function get_SC30_output_length(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_SC30_output_length
 
     End Function
 
-    Public Function get_SC30_power_function(ByRef device As spectrometer_communication) As String
+    Public Function get_SC30_power_function(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_SC30_power_function
 
     End Function
 
-    Public Function get_SC30_sampling_width(ByRef device As spectrometer_communication) As String
+    Public Function get_SC30_sampling_width(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_SC30_sampling_width
 
     End Function
 
-    Public Function get_SC30_start_wavelength(ByRef device As spectrometer_communication) As String
+    Public Function get_SC30_start_wavelength(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_SC30_start_wavelength
 
     End Function
 
-    Public Function get_scan_delay(ByRef device As spectrometer_communication) As String
+    Public Function get_scan_delay(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_scan_delay
 
 
         device.hardware_interface.send_data(_cmd_list.get_cmd_scan_delay.command)
@@ -834,7 +834,7 @@ Public Class SDCM4
 
     End Function
 
-    Public Function get_spectrometer_number(ByRef device As spectrometer_communication) As String
+    Public Function get_spectrometer_number(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_spectrometer_number
 
         device.hardware_interface.send_data(_cmd_list.get_spectrometer_serial_number.command)
         Threading.Thread.Sleep(_cmd_list.get_spectrometer_serial_number.command.Length * no_of_bits_per_byte / device.hardware_interface.data_rate * 1000)
@@ -850,15 +850,15 @@ Public Class SDCM4
 
     End Function
 
-    Public Function get_TEC_on_off(ByRef device As spectrometer_communication) As String
+    Public Function get_TEC_on_off(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_TEC_on_off
 
     End Function
 
-    Public Function get_temperature_offset(ByRef device As spectrometer_communication) As String
+    Public Function get_temperature_offset(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_temperature_offset
 
     End Function
 
-    Public Function get_oversampling(ByRef device As spectrometer_communication) As String
+    Public Function get_oversampling(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_oversampling
 
 
         device.hardware_interface.send_data(_cmd_list.get_oversampling.command)
@@ -872,7 +872,7 @@ Public Class SDCM4
         Return temp
     End Function
 
-    Public Function get_pixel_binning(ByRef device As spectrometer_communication) As String
+    Public Function get_pixel_binning(ByRef device As spectrometer_communication) As String Implements firmware_interface.get_pixel_binning
 
 
         device.hardware_interface.send_data(_cmd_list.get_pixel_binning.command)
@@ -885,7 +885,7 @@ Public Class SDCM4
 
         Return temp
     End Function
-    Public Function set_1KB_comment(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_1KB_comment(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_1KB_comment
 
         Dim no_of_bytes As String = value.Length.ToString
 
@@ -923,7 +923,7 @@ Public Class SDCM4
 
     End Function
 
-    Public Function set_adc_gain(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_adc_gain(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_adc_gain
 
 
         ' Gain, spectrometer number, oversampling, pixel binning and image sensor gain are sent
@@ -942,7 +942,7 @@ Public Class SDCM4
 
     End Function
 
-    Public Function set_adc_offset_voltage(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_adc_offset_voltage(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_adc_offset_voltage
 
 
         ' Only a first reply byte of 6 returns True; anything else, including no reply, returns
@@ -971,15 +971,15 @@ Public Class SDCM4
 
     End Function
 
-    Public Function set_adc_resolution(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_adc_resolution(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_adc_resolution
 
     End Function
 
-    Public Function set_adc_sleep(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_adc_sleep(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_adc_sleep
 
     End Function
 
-    Public Function set_adc_voltage_range(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_adc_voltage_range(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_adc_voltage_range
         device.hardware_interface.send_data(_cmd_list.set_cmd_adc_voltage_range & value)
         Threading.Thread.Sleep(((value.Length + _cmd_list.set_cmd_adc_voltage_range.Length) * no_of_bits_per_byte / device.hardware_interface.data_rate) * 1000)
 
@@ -1004,27 +1004,27 @@ Public Class SDCM4
 
     End Function
 
-    Public Function set_average_scans(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_average_scans(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_average_scans
 
     End Function
 
-    Public Function set_D_factor(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_D_factor(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_D_factor
 
     End Function
 
-    Public Function set_fast_scan_interval(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_fast_scan_interval(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_fast_scan_interval
 
     End Function
 
-    Public Function set_fault_pixels(ByVal value() As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_fault_pixels(ByVal value() As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_fault_pixels
 
     End Function
 
-    Public Function set_I_factor(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_I_factor(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_I_factor
 
     End Function
 
-    Public Function set_imagesensor_gain(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_imagesensor_gain(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_imagesensor_gain
 
         ' value is ignored. high_digital_gain sends 1 and low_digital_gain sends 0, with high
         ' tested first. With neither set nothing is sent, but the wait and read below still run.
@@ -1047,24 +1047,24 @@ Public Class SDCM4
 
     End Function
 
-    Public Function set_integration_time(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_integration_time(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_integration_time
 
     End Function
 
-    Public Function set_measurement_output_format(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_measurement_output_format(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_measurement_output_format
 
 
     End Function
 
-    Public Function set_P_factor(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_P_factor(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_P_factor
 
     End Function
 
-    Public Function set_pixel_count(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_pixel_count(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_pixel_count
 
     End Function
 
-    Public Function set_polyfit_0(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_polyfit_0(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_polyfit_0
 
 
         device.hardware_interface.send_data(_cmd_list.set_cmd_polyfit_0 & value)
@@ -1090,7 +1090,7 @@ Public Class SDCM4
 
     End Function
 
-    Public Function set_polyfit_1(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_polyfit_1(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_polyfit_1
 
 
         device.hardware_interface.send_data(_cmd_list.set_cmd_polyfit_1 & value)
@@ -1114,7 +1114,7 @@ Public Class SDCM4
 
     End Function
 
-    Public Function set_polyfit_2(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_polyfit_2(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_polyfit_2
 
 
         device.hardware_interface.send_data(_cmd_list.set_cmd_polyfit_2 & value)
@@ -1138,7 +1138,7 @@ Public Class SDCM4
 
     End Function
 
-    Public Function set_polyfit_3(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_polyfit_3(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_polyfit_3
 
 
         device.hardware_interface.send_data(_cmd_list.set_cmd_polyfit_3 & value)
@@ -1162,7 +1162,7 @@ Public Class SDCM4
 
     End Function
 
-    Public Function set_polyfit_4(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_polyfit_4(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_polyfit_4
 
 
         device.hardware_interface.send_data(_cmd_list.set_cmd_polyfit_4 & value)
@@ -1185,15 +1185,15 @@ Public Class SDCM4
 
     End Function
 
-    Public Function set_reference_temperature(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_reference_temperature(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_reference_temperature
 
     End Function
 
-    Public Function set_SC30_column_width(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_SC30_column_width(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_SC30_column_width
 
     End Function
 
-    Public Function set_SC30_correction_factor(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_SC30_correction_factor(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_SC30_correction_factor
 
     End Function
 
@@ -1202,7 +1202,7 @@ Public Class SDCM4
     ''' (end_count + 1) * 4096 characters or Substring throws; characters beyond that are not sent.
     ''' For end_count = 2 that is three chunks and 12288 characters.
     ''' </summary>
-    Public Function set_SC30_dataset(ByVal value As String, ByVal end_count As Integer, ByRef device As spectrometer_communication, ByVal device_type As String) As Boolean
+    Public Function set_SC30_dataset(ByVal value As String, ByVal end_count As Integer, ByRef device As spectrometer_communication, ByVal device_type As String) As Boolean Implements firmware_interface.set_SC30_dataset
 
         Dim data_chunk_length As Integer = 4096
 
@@ -1267,27 +1267,27 @@ Public Class SDCM4
 
     End Function
 
-    Public Function set_SC30_end_wavelength(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_SC30_end_wavelength(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_SC30_end_wavelength
 
     End Function
 
-    Public Function set_SC30_iteration_count(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_SC30_iteration_count(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_SC30_iteration_count
 
     End Function
 
-    Public Function set_SC30_power_function(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_SC30_power_function(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_SC30_power_function
 
     End Function
 
-    Public Function set_SC30_sampling_width(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_SC30_sampling_width(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_SC30_sampling_width
 
     End Function
 
-    Public Function set_SC30_start_wavelength(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_SC30_start_wavelength(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_SC30_start_wavelength
 
     End Function
 
-    Public Function set_scan_delay(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_scan_delay(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_scan_delay
 
 
         device.hardware_interface.send_data(_cmd_list.set_cmd_scan_delay & value)
@@ -1312,7 +1312,7 @@ Public Class SDCM4
 
     End Function
 
-    Public Function set_spectrometer_number(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_spectrometer_number(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_spectrometer_number
 
 
         device.hardware_interface.send_data(_cmd_list.set_spectrometer_serial_number & value & vbCr)
@@ -1337,14 +1337,14 @@ Public Class SDCM4
 
     End Function
 
-    Public Function set_TEC_on_off(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_TEC_on_off(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_TEC_on_off
 
     End Function
 
-    Public Function set_temperature_offset(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_temperature_offset(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_temperature_offset
 
     End Function
-    Public Function set_oversampling(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_oversampling(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_oversampling
 
         device.hardware_interface.send_data(_cmd_list.set_oversampling & value & vbCr)
         Threading.Thread.Sleep(((_cmd_list.set_oversampling.Length + value.Length) * no_of_bits_per_byte / device.hardware_interface.data_rate) * 1000)
@@ -1367,7 +1367,7 @@ Public Class SDCM4
         End If
 
     End Function
-    Public Function set_pixel_binning(ByVal value As String, ByRef device As spectrometer_communication) As Boolean
+    Public Function set_pixel_binning(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_pixel_binning
 
 
         device.hardware_interface.send_data(_cmd_list.set_pixel_binning & value & vbCr)
@@ -1396,7 +1396,7 @@ Public Class SDCM4
     ''' read. The last three characters are dropped before the text is returned through value. A
     ''' reply of one character or less returns False and leaves value unchanged.
     ''' </summary>
-    Public Function temperature_measurement(ByRef device As spectrometer_communication, ByRef value As String) As Boolean
+    Public Function temperature_measurement(ByRef device As spectrometer_communication, ByRef value As String) As Boolean Implements firmware_interface.temperature_measurement
 
 
         device.hardware_interface.send_data(_cmd_list.meas_temperature.command)
@@ -1416,7 +1416,7 @@ Public Class SDCM4
 
     End Function
 
-    Public Sub light_measurement(ByRef device As spectrometer_communication)
+    Public Sub light_measurement(ByRef device As spectrometer_communication) Implements firmware_interface.light_measurement
 
         ' The command is "*meas:light <integration time> <scans> 1", where the trailing 1 is
         ' output_format, e.g. "*meas:light 100 10 1".
@@ -1466,7 +1466,7 @@ Public Class SDCM4
     ''' light_output_from_spectrometer. Any other value sends device.integration_time and fills
     ''' light_output_from_spectrometer2. Parsing is the same as in light_measurement.
     ''' </summary>
-    Public Sub light_measurement12(ByRef device As spectrometer_communication, ByVal outputno As Integer, ByVal integratTimeBlue As Single)
+    Public Sub light_measurement12(ByRef device As spectrometer_communication, ByVal outputno As Integer, ByVal integratTimeBlue As Single) Implements firmware_interface.light_measurement12
 
         Dim temp_cmd As String = ""
         If (outputno = 1) Then
@@ -1517,7 +1517,7 @@ Public Class SDCM4
     ''' Same sequence and parsing as light_measurement, using "*meas:dark " and
     ''' dark_output_from_spectrometer.
     ''' </summary>
-    Public Sub dark_measurement(ByRef device As spectrometer_communication)
+    Public Sub dark_measurement(ByRef device As spectrometer_communication) Implements firmware_interface.dark_measurement
 
         Dim temp_cmd As String = _cmd_list.measure_dark & device.integration_time.ToString & " " & device.average_scan.ToString & " " & output_format
 
@@ -1551,7 +1551,7 @@ Public Class SDCM4
     ''' outputno 1 sends integratTimeBlue and fills dark_output_from_spectrometer. Any other value
     ''' sends device.integration_time and fills dark_output_from_spectrometer2.
     ''' </summary>
-    Public Sub dark_measurement12(ByRef device As spectrometer_communication, ByVal outputno As Integer, ByVal integratTimeBlue As Single)
+    Public Sub dark_measurement12(ByRef device As spectrometer_communication, ByVal outputno As Integer, ByVal integratTimeBlue As Single) Implements firmware_interface.dark_measurement12
 
         Dim temp_cmd As String = ""
         If (outputno = 1) Then
@@ -1595,7 +1595,7 @@ Public Class SDCM4
         Next
     End Sub
 
-    Public Sub firmware_reset(ByRef device As spectrometer_communication)
+    Public Sub firmware_reset(ByRef device As spectrometer_communication) Implements firmware_interface.firmware_reset
 
 
 
@@ -1604,7 +1604,7 @@ Public Class SDCM4
     ''' <summary>
     ''' Sends "*para:save". The first reply byte decides the result, and no reply returns False.
     ''' </summary>
-    Public Function save_parameters(ByRef device As spectrometer_communication) As Boolean
+    Public Function save_parameters(ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.save_parameters
 
 
         device.hardware_interface.send_data(_cmd_list.save_permament)
@@ -1672,7 +1672,7 @@ Public Class SDCM4
         comment_data = comment_data.Substring(a, comment_data.Length - a)
     End Sub
 
-    Sub process_comment_line(ByRef comment_data As String, ByRef comment_line_par_group As string_struct_spectrometer_comment, ByRef comment_line_formatted_par_group As struct_spectrometer_comment)
+    Sub process_comment_line(ByRef comment_data As String, ByRef comment_line_par_group As string_struct_spectrometer_comment, ByRef comment_line_formatted_par_group As struct_spectrometer_comment) Implements firmware_interface.process_comment_line
 
         ' Text without "SYSTEM" is replaced by the UV/VIS default after the message. The recursion
         ' ends because that default contains "SYSTEM".

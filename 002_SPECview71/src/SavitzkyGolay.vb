@@ -17,12 +17,12 @@ Public Class SavitzkyGolay
                 MsgBox("Window size is not uneven number- 	Savitzky Golay", vbInformation, "SPECview 7")
                 checkParam = False
             Else
-                savitzkyGolay_size = n2
+                GUI.savitzkyGolay_size = n2
                 If Integer.TryParse(polynomialSGTextBox2.Text, n) = False Then
                     MsgBox("Invalid polynom order input- 	Savitzky Golay", vbInformation, "SPECview 7")
                     checkParam = False
                 Else
-                    savitzkyGolay_order = Convert.ToInt16(polynomialSGTextBox2.Text)
+                    GUI.savitzkyGolay_order = Convert.ToInt16(polynomialSGTextBox2.Text)
                     checkParam = True
                 End If
             End If
@@ -38,8 +38,8 @@ Public Class SavitzkyGolay
     End Sub
 
     Private Sub SavitzkyGolay_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        windowSizeSGTextBox1.Text = savitzkyGolay_size.ToString
-        polynomialSGTextBox2.Text = savitzkyGolay_order.ToString
+        windowSizeSGTextBox1.Text = GUI.savitzkyGolay_size.ToString
+        polynomialSGTextBox2.Text = GUI.savitzkyGolay_order.ToString
     End Sub
 
     Private Sub SG_Cancel_Button_Click(sender As Object, e As EventArgs) Handles SG_Cancel_Button.Click

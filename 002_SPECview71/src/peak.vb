@@ -2,9 +2,9 @@ Public Class peak
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         ' Parsing uses the current culture, matching ToString in peak_Load.
-        peak_sigma_to_avg = Convert.ToSingle(tb_sigma_to_avg.Text.ToString)
-        peak_sigma = Convert.ToSingle(tb_sigma.Text.ToString)
-        peak_smoothing_wd = Convert.ToInt32(tb_smoothing_width.Text.ToString)
+        GUI.peak_sigma_to_avg = Convert.ToSingle(tb_sigma_to_avg.Text.ToString)
+        GUI.peak_sigma = Convert.ToSingle(tb_sigma.Text.ToString)
+        GUI.peak_smoothing_wd = Convert.ToInt32(tb_smoothing_width.Text.ToString)
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
@@ -19,8 +19,8 @@ Public Class peak
     ''' writes back the same values.
     ''' </summary>
     Private Sub peak_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        tb_sigma_to_avg.Text = peak_sigma_to_avg.ToString
-        tb_sigma.Text = peak_sigma.ToString
-        tb_smoothing_width.Text = peak_smoothing_wd.ToString
+        tb_sigma_to_avg.Text = GUI.peak_sigma_to_avg.ToString
+        tb_sigma.Text = GUI.peak_sigma.ToString
+        tb_smoothing_width.Text = GUI.peak_smoothing_wd.ToString
     End Sub
 End Class
