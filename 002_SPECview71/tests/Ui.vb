@@ -1,0 +1,90 @@
+Imports System.Threading
+
+''' <summary>
+''' Starts SPECview 7.1 once for all tests the way its entry point does (My.MyApplication.Run, main form
+''' GUI) on its own UI thread, and runs each test step on that thread, where GUI's default instance lives.
+''' Dialogs are answered as a user would: a handler in Dialogs acts in a dialog of that form type when it
+''' opens; in a message box the button named in Answer is pressed (the first one when none is named), and
+''' its caption and text are kept in Shown.
+''' </summary>
+Public NotInheritable Class Ui
+    Public Shared ReadOnly Shown As New List(Of String)
+    Public Shared Answer As String = ""
+    Public Shared ReadOnly Dialogs As New Dictionary(Of String, Action(Of Form))
+    Private Shared ReadOnly handled As New HashSet(Of Form)
+    Private Shared main As Form
+
+    Shared Sub New()
+        Dim t As New Thread(Sub() SPECview_7_1.My.MyProject.Application.Run(New String() {}))
+        t.SetApartmentState(ApartmentState.STA)
+        t.IsBackground = True
+        t.Start()
+        Dim waited As Integer = 0
+        Do While main Is Nothing
+            Thread.Sleep(100)
+            waited += 100
+            If waited > 60000 Then Throw New TimeoutException("main form not shown")
+            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                If TypeOf f Is SPECview_7_1.GUI AndAlso f.IsHandleCreated AndAlso f.Visible Then main = f
+            Next
+        Loop
+        main.Invoke(New Action(Sub()
+                                   Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
+                                   AddHandler timer.Tick, AddressOf AnswerDialogs
+                                   timer.Start()
+                               End Sub))
+    End Sub
+
+    Public Shared ReadOnly Property MainForm As SPECview_7_1.GUI
+        Get
+            Return CType(main, SPECview_7_1.GUI)
+        End Get
+    End Property
+
+    Public Shared Sub Run(ByVal action As Action)
+        Dim failure As Exception = Nothing
+        main.Invoke(New Action(Sub()
+                                   Try
+                                       action()
+                                   Catch ex As Exception
+                                       failure = ex
+                                   End Try
+                               End Sub))
+        If failure IsNot Nothing Then Throw New Exception("on the UI thread: " & failure.ToString(), failure)
+    End Sub
+
+    Public Shared Function Run(Of T)(ByVal f As Func(Of T)) As T
+        Dim result As T
+        Run(Sub() result = f())
+        Return result
+    End Function
+
+    ''' <summary>
+    ''' Waits, letting the UI thread work, until the condition holds on it.
+    ''' </summary>
+    Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal ms As Integer = 30000)
+        Dim sw = Stopwatch.StartNew()
+        Do Until Run(condition)
+            If sw.ElapsedMilliseconds > ms Then Throw New TimeoutException("condition not reached; shown: " & String.Join(" | ", Shown))
+            Thread.Sleep(50)
+        Loop
+    End Sub
+
+    Private Shared Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            Dim name As String = f.GetType().Name
+            If Dialogs.ContainsKey(name) AndAlso f.Visible AndAlso handled.Add(f) Then
+                Dialogs(name)(f)
+            ElseIf name = "MessageBoxForm" AndAlso handled.Add(f) Then
+                Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                SyncLock Shown
+                    Shown.Add(f.Text & ": " & CStr(f.GetType().GetField("msgbox_text", flags).GetValue(f)))
+                End SyncLock
+                Dim buttons = CType(f.GetType().GetField("buttons", flags).GetValue(f), Button()).Where(Function(b) b IsNot Nothing).ToList()
+                Dim pick = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = Answer)
+                If pick Is Nothing Then pick = buttons.FirstOrDefault()
+                If pick IsNot Nothing Then pick.PerformClick() Else f.Close()
+            End If
+        Next
+    End Sub
+End Class

@@ -1,0 +1,39 @@
+#!/usr/bin/env bash
+# One entry point for both programs:
+#   bash run.sh test           builds everything (both programs, their tests and the stand-ins) and runs all tests
+#   bash run.sh start [mode]   builds, starts the simulated spectrometer(s) and SPECview 7.1 under Xvfb, and stops
+#                              the devices when the program ends; mode: simple (one UV/VIS SDCM3, default) or
+#                              extended (a UV/VIS SDCM2 beside a NIR BIM)
+set -euo pipefail
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+xunit=~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe
+
+build() {
+  gcc -shared -fPIC -O2 -o stubs/native/libSC30T.so stubs/native/SC30T.c -lm
+  gcc -shared -fPIC -o stubs/ptyioctl/libptyioctl.so stubs/ptyioctl/ptyioctl.c -ldl
+  for p in 001_WelleTro/src/WelleTro.csproj 001_WelleTro/tests/WelleTro.Tests.csproj \
+           stubs/sim/SpectrometerSim.vbproj 002_SPECview71/src/SPECview71.vbproj 002_SPECview71/tests/SPECview71.Tests.vbproj; do
+    dotnet build "$p" -nologo -v q -clp:ErrorsOnly
+  done
+}
+
+case "${1:-test}" in
+  test)
+    build
+    mono "$xunit" 001_WelleTro/tests/bin/Debug/net48/WelleTro.Tests.dll
+    LD_PRELOAD=$PWD/stubs/ptyioctl/libptyioctl.so xvfb-run -a mono "$xunit" 002_SPECview71/tests/bin/Debug/net48/SPECview71.Tests.dll -parallel none
+    ;;
+  start)
+    build
+    trap 'stubs/devices.sh stop' EXIT
+    if [ "${2:-simple}" = extended ]; then
+      stubs/devices.sh start sdcm2 67596063 90
+      stubs/devices.sh start bim 24596064 91
+    else
+      stubs/devices.sh start sdcm3 67123456 90
+    fi
+    LD_PRELOAD=$PWD/stubs/ptyioctl/libptyioctl.so xvfb-run -a mono 002_SPECview71/src/bin/Debug/net48/SPECview71.exe
+    ;;
+  *) echo "usage: bash run.sh test | bash run.sh start [simple|extended]"; exit 2 ;;
+esac
