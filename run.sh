@@ -22,7 +22,7 @@ case "${1:-test}" in
   test)
     build
     mono "$xunit" 001_WelleTro/tests/bin/Debug/net48/WelleTro.Tests.dll
-    LD_PRELOAD=$PWD/stubs/ptyioctl/libptyioctl.so xvfb-run -a mono "$xunit" 002_SPECview71/tests/bin/Debug/net48/SPECview71.Tests.dll -parallel none
+    HOME=$(mktemp -d) LD_PRELOAD=$PWD/stubs/ptyioctl/libptyioctl.so xvfb-run -a mono "$xunit" 002_SPECview71/tests/bin/Debug/net48/SPECview71.Tests.dll -parallel none -noshadow
     ;;
   start)
     build

@@ -251,13 +251,13 @@ Public Class COM_port : Implements hardware_interface, IDisposable
         _current_output_byte = New Byte() {}
 
         ' The array is sized to BytesToRead at this moment. With nothing buffered it stays empty
-        ' and Read gets a count of zero.
+        ' and nothing is read (Mono's Read waits for data even for a count of zero).
         For counter = 0 To _spectrometer_serial_port.BytesToRead - 1
             ReDim Preserve da(counter)
             da(counter) = Nothing
         Next
 
-        _spectrometer_serial_port.Read(da, 0, da.Length)
+        If da.Length > 0 Then _spectrometer_serial_port.Read(da, 0, da.Length)
 
         '********* new stripped code
 
@@ -324,7 +324,7 @@ Public Class COM_port : Implements hardware_interface, IDisposable
             da(counter) = Nothing
         Next
 
-        _spectrometer_serial_port.Read(da, 0, da.Length)
+        If da.Length > 0 Then _spectrometer_serial_port.Read(da, 0, da.Length)
 
         _current_output_byte = da
 
@@ -386,7 +386,7 @@ Public Class COM_port : Implements hardware_interface, IDisposable
             da_temp(counter) = Nothing
         Next
 
-        _spectrometer_serial_port.Read(da_temp, 0, da_temp.Length)
+        If da_temp.Length > 0 Then _spectrometer_serial_port.Read(da_temp, 0, da_temp.Length)
 
         da = New Byte() {}
         da = db.Concat(da_temp).ToArray()

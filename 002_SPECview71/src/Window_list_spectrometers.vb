@@ -479,11 +479,10 @@ Public Class Window_list_spectrometers
 #Region "Buttons"
 
     Private Sub OK_Button_Click(sender As Object, e As EventArgs) Handles OK_Button.Click
-        ' The dialog is shown with ShowDialog, so Close only ends it after this handler returns.
-        ' The grid rows and selections read by the connection are still in place, and the
-        ' FormClosed cleanup runs afterwards.
-        Me.Close()
+        ' The connection reads the grid rows and selections, so it runs before Close: the
+        ' FormClosed cleanup empties the grids (under Mono already inside Close).
         connect_to_user_selected_spectrometer()
+        Me.Close()
     End Sub
 
     Private Sub Cancel_Button_Click(sender As Object, e As EventArgs) Handles Cancel_Button.Click

@@ -2,6 +2,6 @@ Public Class StartTests
     <Fact>
     Public Sub MainWindowStartsReadyToConnect()
         Assert.True(Ui.Run(Function() Ui.MainForm.Visible))
-        Assert.Empty(Ui.Shown)
+        Assert.Empty(Ui.AtStart)
     End Sub
 End Class

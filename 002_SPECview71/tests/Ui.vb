@@ -9,12 +9,21 @@ Imports System.Threading
 ''' </summary>
 Public NotInheritable Class Ui
     Public Shared ReadOnly Shown As New List(Of String)
+    ''' <summary>
+    ''' The message boxes shown while the program started.
+    ''' </summary>
+    Public Shared ReadOnly AtStart As New List(Of String)
     Public Shared Answer As String = ""
-    Public Shared ReadOnly Dialogs As New Dictionary(Of String, Action(Of Form))
+    Public Shared ReadOnly Dialogs As New Dictionary(Of String, Action(Of Form))   ' set on the UI thread (Ui.Run)
     Private Shared ReadOnly handled As New HashSet(Of Form)
     Private Shared main As Form
 
     Shared Sub New()
+        ' The program's own start has a base directory that ends in a separator, which it appends file
+        ' names to; the test runner's domain has none.
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim setup = GetType(AppDomain).GetProperty("SetupInformationNoCopy", flags).GetValue(AppDomain.CurrentDomain)
+        setup.GetType().GetField("application_base", flags).SetValue(setup, IO.Path.GetDirectoryName(GetType(Ui).Assembly.Location) & IO.Path.DirectorySeparatorChar)
         Dim t As New Thread(Sub() SPECview_7_1.My.MyProject.Application.Run(New String() {}))
         t.SetApartmentState(ApartmentState.STA)
         t.IsBackground = True
@@ -33,6 +42,10 @@ Public NotInheritable Class Ui
                                    AddHandler timer.Tick, AddressOf AnswerDialogs
                                    timer.Start()
                                End Sub))
+        Thread.Sleep(500)
+        SyncLock Shown
+            AtStart.AddRange(Shown)
+        End SyncLock
     End Sub
 
     Public Shared ReadOnly Property MainForm As SPECview_7_1.GUI
@@ -74,7 +87,7 @@ Public NotInheritable Class Ui
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             Dim name As String = f.GetType().Name
             If Dialogs.ContainsKey(name) AndAlso f.Visible AndAlso handled.Add(f) Then
-                Dialogs(name)(f)
+                main.BeginInvoke(New Action(Sub() Dialogs(name)(f)))
             ElseIf name = "MessageBoxForm" AndAlso handled.Add(f) Then
                 Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
                 SyncLock Shown
@@ -83,7 +96,7 @@ Public NotInheritable Class Ui
                 Dim buttons = CType(f.GetType().GetField("buttons", flags).GetValue(f), Button()).Where(Function(b) b IsNot Nothing).ToList()
                 Dim pick = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = Answer)
                 If pick Is Nothing Then pick = buttons.FirstOrDefault()
-                If pick IsNot Nothing Then pick.PerformClick() Else f.Close()
+                main.BeginInvoke(New Action(Sub() If pick IsNot Nothing Then pick.PerformClick() Else f.Close()))
             End If
         Next
     End Sub
