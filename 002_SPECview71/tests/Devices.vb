@@ -2,15 +2,10 @@
 ''' Starts and stops simulated spectrometers through stubs/devices.sh, each with a fresh state.
 ''' </summary>
 Public Module Devices
-    Public ReadOnly Root As String = FindRoot()
-
-    Private Function FindRoot() As String
-        Dim dir = New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until IO.Directory.Exists(IO.Path.Combine(dir.FullName, "stubs"))
-            dir = dir.Parent
-        Loop
-        Return dir.FullName
-    End Function
+    ''' <summary>
+    ''' The tests run from the repository's top folder (run.sh).
+    ''' </summary>
+    Public ReadOnly Root As String = Environment.CurrentDirectory
 
     Public Sub Start(ByVal electronics As String, ByVal serial As String, ByVal n As Integer)
         IO.File.Delete("/tmp/spectrometer" & n & ".state")
