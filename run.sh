@@ -18,14 +18,26 @@ build() {
   done
 }
 
+# A PDF printer (cups-pdf, files in ~/PDF of the user) stands in for a printer.
+printer() {
+  if ! lpstat -r 2>/dev/null | grep -q "scheduler is running"; then
+    cupsd
+    for _ in $(seq 50); do lpstat -r 2>/dev/null | grep -q "scheduler is running" && break; sleep 0.2; done
+  fi
+  lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null
+  lpadmin -d PDF
+}
+
 case "${1:-test}" in
   test)
     build
+    printer
     mono "$xunit" 001_WelleTro/tests/bin/Debug/net48/WelleTro.Tests.dll
     HOME=$(mktemp -d) LD_PRELOAD=$PWD/stubs/ptyioctl/libptyioctl.so xvfb-run -a mono "$xunit" 002_SPECview71/tests/bin/Debug/net48/SPECview71.Tests.dll -parallel none -noshadow
     ;;
   start)
     build
+    printer
     trap 'stubs/devices.sh stop' EXIT
     if [ "${2:-simple}" = extended ]; then
       stubs/devices.sh start sdcm2 67596063 90

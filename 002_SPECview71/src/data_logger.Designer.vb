@@ -57,7 +57,6 @@ Partial Class data_logger
         DataGridViewCellStyle5.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
         Me.dgv_data_logger.RowHeadersDefaultCellStyle = DataGridViewCellStyle5
         Me.dgv_data_logger.RowHeadersVisible = False
-        Me.dgv_data_logger.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullColumnSelect
         Me.dgv_data_logger.Size = New System.Drawing.Size(204, 753)
         Me.dgv_data_logger.TabIndex = 0
         '
@@ -90,6 +89,8 @@ Partial Class data_logger
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.SizableToolWindow
         Me.Name = "data_logger"
         Me.Text = "Data log"
+        ' Set after the columns are made NotSortable: Mono checks their sort mode here at once, not at EndInit.
+        Me.dgv_data_logger.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullColumnSelect
         CType(Me.dgv_data_logger, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 

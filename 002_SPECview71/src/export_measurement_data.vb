@@ -427,11 +427,12 @@ Module export_measurement_data
         app.Quit()
 
         ' COM references are released, then finalizers run and a collection is forced, all before
-        ' the kill, so no wrapper still points at the process when it ends.
-        Marshal.ReleaseComObject(chart)
-        Marshal.ReleaseComObject(parameters)
-        Marshal.ReleaseComObject(workbook)
-        Marshal.ReleaseComObject(app)
+        ' the kill, so no wrapper still points at the process when it ends. Only COM objects can be
+        ' released; an Excel made without COM (Mono) has none and throws ArgumentException here.
+        If Marshal.IsComObject(chart) Then Marshal.ReleaseComObject(chart)
+        If Marshal.IsComObject(parameters) Then Marshal.ReleaseComObject(parameters)
+        If Marshal.IsComObject(workbook) Then Marshal.ReleaseComObject(workbook)
+        If Marshal.IsComObject(app) Then Marshal.ReleaseComObject(app)
 
         GC.WaitForPendingFinalizers()
         GC.Collect()
@@ -521,10 +522,10 @@ Module export_measurement_data
         workbook.Close()
         app.Quit()
 
-        Marshal.ReleaseComObject(chart)
-        Marshal.ReleaseComObject(parameters)
-        Marshal.ReleaseComObject(workbook)
-        Marshal.ReleaseComObject(app)
+        If Marshal.IsComObject(chart) Then Marshal.ReleaseComObject(chart)
+        If Marshal.IsComObject(parameters) Then Marshal.ReleaseComObject(parameters)
+        If Marshal.IsComObject(workbook) Then Marshal.ReleaseComObject(workbook)
+        If Marshal.IsComObject(app) Then Marshal.ReleaseComObject(app)
 
 
         GC.WaitForPendingFinalizers()

@@ -983,13 +983,14 @@ Module special_function
 
             NewWorkbook.Close()
             ExcelFile.Quit()
-            If Not NewWorksheet_Sheet2 Is Nothing Then
+            ' Only COM objects can be released; an Excel made without COM (Mono) has none.
+            If Not NewWorksheet_Sheet2 Is Nothing AndAlso Marshal.IsComObject(NewWorksheet_Sheet2) Then
                 Marshal.ReleaseComObject(NewWorksheet_Sheet2)
             End If
-            If Not NewWorkbook Is Nothing Then
+            If Not NewWorkbook Is Nothing AndAlso Marshal.IsComObject(NewWorkbook) Then
                 Marshal.ReleaseComObject(NewWorkbook)
             End If
-            If Not ExcelFile Is Nothing Then
+            If Not ExcelFile Is Nothing AndAlso Marshal.IsComObject(ExcelFile) Then
                 Marshal.ReleaseComObject(ExcelFile)
             End If
             ExcelFile = Nothing

@@ -3,9 +3,13 @@
 ''' </summary>
 Public Module Devices
     ''' <summary>
-    ''' The tests run from the repository's top folder (run.sh).
+    ''' The repository's top folder, two above this file's folder when it was built.
     ''' </summary>
-    Public ReadOnly Root As String = Environment.CurrentDirectory
+    Public ReadOnly Root As String = TopFolder()
+
+    Private Function TopFolder(<Runtime.CompilerServices.CallerFilePath> Optional ByVal here As String = "") As String
+        Return IO.Path.GetFullPath(IO.Path.Combine(IO.Path.GetDirectoryName(here), "..", ".."))
+    End Function
 
     Public Sub Start(ByVal electronics As String, ByVal serial As String, ByVal n As Integer)
         IO.File.Delete("/tmp/spectrometer" & n & ".state")

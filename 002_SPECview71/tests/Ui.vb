@@ -84,6 +84,7 @@ Public NotInheritable Class Ui
     End Sub
 
     Private Shared Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
+        handled.RemoveWhere(Function(f) Not f.Visible)   ' a default-instance dialog opens again as the same form
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             Dim name As String = f.GetType().Name
             If Dialogs.ContainsKey(name) AndAlso f.Visible AndAlso handled.Add(f) Then
