@@ -33,7 +33,11 @@ case "${1:-test}" in
     build
     printer
     mono "$xunit" 001_WelleTro/tests/bin/Debug/net48/WelleTro.Tests.dll
-    HOME=$(mktemp -d) LD_PRELOAD=$PWD/stubs/ptyioctl/libptyioctl.so xvfb-run -a mono "$xunit" 002_SPECview71/tests/bin/Debug/net48/SPECview71.Tests.dll -parallel none -noshadow
+    # Each test class starts the program afresh in its own process, as a user's session would.
+    for class in $(cd 002_SPECview71/tests && ls *Tests.vb | sed 's/\.vb$//'); do
+      HOME=$(mktemp -d) LD_PRELOAD=$PWD/stubs/ptyioctl/libptyioctl.so xvfb-run -a mono "$xunit" \
+        002_SPECview71/tests/bin/Debug/net48/SPECview71.Tests.dll -parallel none -noshadow -class "SPECview71.Tests.$class"
+    done
     ;;
   start)
     build

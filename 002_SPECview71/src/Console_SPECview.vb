@@ -403,6 +403,8 @@ Public Class Console_SPECview
 
         ' This shows the whole file length, however many chunks were written.
         tb_sent_bytes.Text = file_data.Length.ToString
+        ' As after a typed send, the reply is collected and shown.
+        bool_data_sent = True
 
     End Sub
     Private Sub Wait_for_data(ByVal len As Int32)
@@ -435,10 +437,11 @@ Public Class Console_SPECview
                     Thread.Sleep(block_delay)
                     'If there is something to read from the buffer do this (otherwise not)
                     thread_append_bytes_in_buffer()
-                    ' ReDim to -1 gives an empty array when nothing is waiting, so the read and
-                    ' combine steps see zero bytes.
+                    ' ReDim to -1 gives an empty array when nothing is waiting; then nothing is read
+                    ' (Mono's Read waits for data even for a count of zero) and the combine step sees
+                    ' zero bytes. The read takes the array's length, not a second BytesToRead.
                     ReDim current_bytes(Port.BytesToRead - 1)
-                    Port.Read(current_bytes, 0, Port.BytesToRead)
+                    If current_bytes.Length > 0 Then Port.Read(current_bytes, 0, current_bytes.Length)
                     combine_receive_bytes(current_bytes, received_data_bytes)
                     'Let the thread sleep for the block delay until the something else comes in. 
                     Thread.Sleep(block_delay)

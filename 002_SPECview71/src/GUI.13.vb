@@ -231,7 +231,9 @@ Partial Public Class GUI
         ' with a limit of 1000, saving happens when row 1001 is added.
         If temperature_data_log.dgv_temperature_log.Rows.Count > GUI.limit_auto_clear_temp_log Then
 
-            auto_save_temperature_log(log_date.Date.ToShortDateString & "_" & log_date.ToString("HH.mm.ss"))
+            ' The date is written with '_' as the other backups are: a short date may hold '/', which a
+            ' file name cannot.
+            auto_save_temperature_log(log_date.ToString("yyyy_MM_dd") & "_" & log_date.ToString("HH.mm.ss"))
             temperature_data_log.dgv_temperature_log.Rows.Clear()
         End If
 

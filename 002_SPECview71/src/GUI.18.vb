@@ -134,10 +134,10 @@ Partial Public Class GUI
     End Sub
 
     Private Sub plot_GDC_fit_on_MSchart(ByRef y_val() As Single, ByRef x_val() As Single)
-        ' current_data_series(0) is replaced only in MSchart mode. Otherwise the plot goes to the
+        ' current_data_series is replaced only in MSchart mode. Otherwise the plot goes to the
         ' series that is already current.
         If bool_working_in_Mschart Then
-            current_data_series(0) = Mschart.mschart_format_for_GDC_measurement()
+            current_data_series = Mschart.mschart_format_for_GDC_measurement()
         End If
 
         Dim x_plot() As Double
@@ -411,7 +411,7 @@ Partial Public Class GUI
 
     Private Sub plot_diff_on_MSchart(ByRef y_val() As Single, ByRef x_val() As Single, ByVal tmp_str As String)
         If bool_working_in_Mschart Then
-            current_data_series(0) = Mschart.mschart_format_for_differentiation_measurement(tmp_str)
+            current_data_series = Mschart.mschart_format_for_differentiation_measurement(tmp_str)
         End If
 
         Dim x_plot() As Double
@@ -537,9 +537,9 @@ Partial Public Class GUI
     Private Sub A2TextBox_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles A2TextBox.KeyUp
         If e.KeyCode = Keys.Enter Then
             If SC30TSet.Default.SC30TSwitchOn1 Then
-                ' Item 2 of clb_curvefitting is the SC30T entry checked here. The input is still
+                ' Item 3 of clb_curvefitting is the SC30T entry checked here. The input is still
                 ' accepted when it is unchecked.
-                If clb_curvefitting.GetItemChecked(2) = False Then
+                If clb_curvefitting.GetItemChecked(3) = False Then
                     MsgBox("SC30T is now not active-please check it below - " & vbTab & "SC30T", MsgBoxStyle.Information, module_name)
                 End If
 
@@ -566,6 +566,8 @@ Partial Public Class GUI
     End Sub
 
     Private Sub SplitGraphToolStripButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SplitGraphToolStripButton.Click
+        ' The toolbar twin of Diagram -> View2: toggles the divided view the same way.
+        View2ToolStripMenuItem.PerformClick()
     End Sub
 
     Private Sub View2ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles View2ToolStripMenuItem.Click

@@ -279,6 +279,10 @@ Partial Public Class GUI
         'Display the version and other information recorded in the Assembly property of the software
         AboutBox1.ShowDialog(Me)
     End Sub
+    Private Sub HotkeysToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles HotkeysToolStripMenuItem.Click
+        'Display the table of the hot keys
+        Hotkeys.Show()
+    End Sub
     Private Sub mbar_ShowProperties_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mbar_ShowProperties.Click
 
         spectrometer_properties.remove_all_tab_pages()

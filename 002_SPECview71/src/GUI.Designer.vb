@@ -108,6 +108,7 @@ Partial Class GUI
         Me.tbar_console = New System.Windows.Forms.ToolStripMenuItem()
         Me.mbar_datalog = New System.Windows.Forms.ToolStripMenuItem()
         Me.HelpToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.HotkeysToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.toolStripSeparator7 = New System.Windows.Forms.ToolStripSeparator()
         Me.AboutToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStrip1 = New System.Windows.Forms.ToolStrip()
@@ -979,10 +980,16 @@ Partial Class GUI
         '
         'HelpToolStripMenuItem
         '
-        Me.HelpToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.toolStripSeparator7, Me.AboutToolStripMenuItem})
+        Me.HelpToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.HotkeysToolStripMenuItem, Me.toolStripSeparator7, Me.AboutToolStripMenuItem})
         Me.HelpToolStripMenuItem.Name = "HelpToolStripMenuItem"
         Me.HelpToolStripMenuItem.Size = New System.Drawing.Size(53, 24)
         Me.HelpToolStripMenuItem.Text = "&Help"
+        '
+        'HotkeysToolStripMenuItem
+        '
+        Me.HotkeysToolStripMenuItem.Name = "HotkeysToolStripMenuItem"
+        Me.HotkeysToolStripMenuItem.Size = New System.Drawing.Size(134, 26)
+        Me.HotkeysToolStripMenuItem.Text = "&Hotkeys"
         '
         'toolStripSeparator7
         '

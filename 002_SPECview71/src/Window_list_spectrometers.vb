@@ -624,7 +624,7 @@ Public Class Window_list_spectrometers
 
         ' This runs after both property reads. In extended mode the SC30 entry and flag therefore
         ' always end up off, even if one of the devices had an SC30 dataset.
-        GUI.clb_curvefitting.SetItemCheckState(2, CheckState.Unchecked)
+        GUI.clb_curvefitting.SetItemCheckState(4, CheckState.Unchecked)
         GUI.bool_SC30_dataset_available = False
         RaiseEvent event_reset_status_bar()
 
@@ -695,18 +695,18 @@ Public Class Window_list_spectrometers
             get_general_parameters_uv_vis(instance_spectrometer, instance_spectrometer.general_properties, instance_spectrometer.string_comment_line_properties)
         End If
 
-        ' A section value above 1 means the comment block points to an SC30 dataset. Item 2 of
+        ' A section value above 1 means the comment block points to an SC30 dataset. Item 4 of
         ' clb_curvefitting is the matching curve-fitting entry.
         If instance_spectrometer.format_converted_comment_line_properties.section > 1 Then
 
             get_SC30_dataset(instance_spectrometer, instance_spectrometer.general_properties, instance_spectrometer.string_comment_line_properties)
             GUI.bool_SC30_dataset_available = True
             GUI.status_of_data_processing_tools.bool_SC30 = True
-            GUI.clb_curvefitting.SetItemCheckState(2, CheckState.Checked)
+            GUI.clb_curvefitting.SetItemCheckState(4, CheckState.Checked)
         Else
             GUI.bool_SC30_dataset_available = False
             GUI.status_of_data_processing_tools.bool_SC30 = False
-            GUI.clb_curvefitting.SetItemCheckState(2, CheckState.Unchecked)
+            GUI.clb_curvefitting.SetItemCheckState(4, CheckState.Unchecked)
         End If
 
         irr_filename = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\SPECview\" & serial_number & "_irradiance.txt"
@@ -781,11 +781,11 @@ Public Class Window_list_spectrometers
             get_SC30_dataset(instance_spectrometer, instance_spectrometer.general_properties, instance_spectrometer.string_comment_line_properties)
             GUI.bool_SC30_dataset_available = True
             GUI.status_of_data_processing_tools.bool_SC30 = True
-            GUI.clb_curvefitting.SetItemCheckState(2, CheckState.Checked)
+            GUI.clb_curvefitting.SetItemCheckState(4, CheckState.Checked)
         Else
             GUI.bool_SC30_dataset_available = False
             GUI.status_of_data_processing_tools.bool_SC30 = False
-            GUI.clb_curvefitting.SetItemCheckState(2, CheckState.Unchecked)
+            GUI.clb_curvefitting.SetItemCheckState(4, CheckState.Unchecked)
         End If
 
         irr_filename = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\SPECview\" & serial_number & "_irradiance.txt"

@@ -622,7 +622,7 @@ Module special_function
 
         End If
         ' Settings path: AMatrix_doNorm set means isNormA is False. is_A becomes 1 only if
-        ' AMatrix_Electr is set and contained in the sensor name. Otherwise the values are loaded
+        ' AMatrix_Electr is set and its sensor name (up to the first blank) is contained in the sensor name. Otherwise the values are loaded
         ' but 0 is returned.
         If A_MatrixName.Equals("") Or is_A = 0 Then
             If SC30TSet.Default.AutoAMat_Select Then MsgBox("No A-Matrix-from Elektronic found-take it from settings now!" & SC30TSet.Default.AMatrixName & " (SC30T)", MsgBoxStyle.Critical) : SC30TSet.Default.AutoAMat_Select = False
@@ -632,7 +632,7 @@ Module special_function
             isNormA = True
             If SC30TSet.Default.AMatrix_doNorm Then isNormA = False
             If Not String.IsNullOrEmpty(SC30TSet.Default.AMatrix_Electr) Then
-                If ImageSensor.Contains(SC30TSet.Default.AMatrix_Electr) Then is_A = 1 Else MsgBox("Caution: A-Matrix from Settings and not the automatically - to connected Electronic =" & ImageSensor & "- this doesn`t fit - SC30T is switched off!", MsgBoxStyle.Exclamation)
+                If ImageSensor.Contains(SC30TSet.Default.AMatrix_Electr.Split(" "c)(0)) Then is_A = 1 Else MsgBox("Caution: A-Matrix from Settings and not the automatically - to connected Electronic =" & ImageSensor & "- this doesn`t fit - SC30T is switched off!", MsgBoxStyle.Exclamation)
             End If
 
         End If
