@@ -33,10 +33,14 @@ case "${1:-test}" in
     build
     printer
     mono "$xunit" 001_WelleTro/tests/bin/Debug/net48/WelleTro.Tests.dll
-    # Each test class starts the program afresh in its own process, as a user's session would.
+    # Each test class starts the program afresh in its own process, as a user's session would. Mono may time out
+    # finalizing the test domain after all tests finished (exit code 1, no summary): a class passes when its run
+    # finished with no failed test.
     for class in $(cd 002_SPECview71/tests && ls *Tests.vb | sed 's/\.vb$//'); do
-      HOME=$(mktemp -d) LD_PRELOAD=$PWD/stubs/ptyioctl/libptyioctl.so xvfb-run -a mono "$xunit" \
-        002_SPECview71/tests/bin/Debug/net48/SPECview71.Tests.dll -parallel none -noshadow -class "SPECview71.Tests.$class"
+      out=$(mktemp)
+      HOME=$(mktemp -d) LD_PRELOAD=$PWD/stubs/ptyioctl/libptyioctl.so timeout 900 xvfb-run -a mono "$xunit" \
+        002_SPECview71/tests/bin/Debug/net48/SPECview71.Tests.dll -parallel none -noshadow -class "SPECview71.Tests.$class" 2>&1 | tee "$out" || true
+      grep -q "Finished: *SPECview71.Tests" "$out" && ! grep -q "\[FAIL\]" "$out" || { echo "$class failed"; exit 1; }
     done
     ;;
   start)
