@@ -56,7 +56,10 @@ Public Class ConnectTests
                    End Sub)
             Assert.Equal(1, rows)
         Finally
-            silent.Kill()
+            silent.Kill()   ' a killed socat leaves its links, which a later pseudo-terminal would reuse
+            silent.WaitForExit()
+            IO.File.Delete("/dev/ttyUSB92")
+            IO.File.Delete("/tmp/silent92")
             Devices.StopAll()
         End Try
     End Sub

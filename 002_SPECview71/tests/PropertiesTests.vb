@@ -140,12 +140,11 @@ Public Class PropertiesTests
 
     ''' <summary>
     ''' The flashed comment keeps every field at its place: a longer value is cut to the field's width,
-    ''' a shorter one filled with '_'. Not on the NIR tab: the simulated BIM's comment (as the program's
-    ''' default NIR line) has its fields from "Sectio:" on two characters later than format_nir_comment
-    ''' cuts them, so the flash breaks "DEFPIXEL:" and the reconnect stops in the device list.
+    ''' a shorter one filled with '_'.
     ''' </summary>
     <Theory>
     <InlineData("sdcm3", "67123456", "uv")>
+    <InlineData("bim", "24596064", "nir")>
     Public Sub FlashCommentKeepsTheFieldWidths(ByVal electronics As String, ByVal number As String, ByVal tab As String)
         WithDevice(electronics, number, Sub()
             EditProperties(Sub(f)

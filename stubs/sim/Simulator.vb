@@ -138,11 +138,11 @@ Module Simulator
         If sdcm Then state("pixbin") = "1" : state("ovsamp") = "1"
         If electronics = "sdcm4" OrElse electronics = "baskit" Then state("devnum") = If(electronics = "baskit", "317", "100")
         If nir Then
-            state("comment") = "224NIR-SYSTEM*Factor:1.00*COL:5__ROW:0__" & prefix & six & "************_SIMULATED____********_NIR_P**" &
+            state("comment") = "224NIR-SYSTEM*Factor:1.00*COL:5__ROW:0__" & prefix & six & "************_SIMULATED__********_NIR_P**" &
                 "Sectio:00*NumberOfSubpixels:10_*minWavelength:1100*maxWavelength:1700*SC30_Staerke:0.5__SC30_Konvergenz:1.5_*" &
                 "SC30_Fuss:3__SC30minWavelength:909_*SC30maxWavelength:1860*SpectrometerType:T*DEFPIXEL:0;0;0;0;0;"
         Else
-            state("comment") = "UV/VIS-SYSTEM*Factor:0.65*COL:1__ROW:0__" & prefix & six & ";4_***_***SIMULATED____********SDCM_VIS16*" &
+            state("comment") = "UV/VIS-SYSTEM*Factor:0.65*COL:1__ROW:0__" & prefix & six & ";4_***_***SIMULATED__********SDCM_VIS16*" &
                 "Sectio:00*NumberOfSubpixels:10_*minWavelength:350_*maxWavelength:1050*SC30_Staerke:0.08_SC30_Konvergenz:1.5_*" &
                 "SC30_Fuss:3__SC30minWavelength:330_*SC30maxWavelength:1080*SpectrometerType:T*"
         End If
