@@ -83,11 +83,25 @@ Public NotInheritable Class Ui
         Loop
     End Sub
 
+    ''' <summary>
+    ''' A dialog that closes and opens again between two timer ticks is answered again.
+    ''' </summary>
+    Private Shared Sub ForgetWhenHidden(ByVal f As Form)
+        Dim onHide As EventHandler = Nothing
+        onHide = Sub(s, e)
+                     If f.Visible Then Return
+                     handled.Remove(f)
+                     RemoveHandler f.VisibleChanged, onHide
+                 End Sub
+        AddHandler f.VisibleChanged, onHide
+    End Sub
+
     Private Shared Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
         handled.RemoveWhere(Function(f) Not f.Visible)   ' a default-instance dialog opens again as the same form
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             Dim name As String = f.GetType().Name
             If Dialogs.ContainsKey(name) AndAlso f.Visible AndAlso handled.Add(f) Then
+                ForgetWhenHidden(f)
                 main.BeginInvoke(New Action(Sub() Dialogs(name)(f)))
             ElseIf name = "MessageBoxForm" AndAlso handled.Add(f) Then
                 Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
