@@ -129,9 +129,10 @@ Partial Public Class GUI
         Dim hasNegRefVals As Boolean = False
         Dim hasFoundZeroRefVals As Boolean = False
 
-        ' The caller must allocate transmission_output, absorbance_output and temp_sample with
-        ' at least as many elements as reference_output. Elements are written in place, and
-        ' the arrays are never resized.
+        ' The outputs take the reference's length (a Lagrange reference lies on the finer filtered
+        ' axis); temp_sample must have at least as many elements.
+        If transmission_output Is Nothing OrElse transmission_output.Length <> reference_output.Length Then ReDim Preserve transmission_output(reference_output.Length - 1)
+        If absorbance_output Is Nothing OrElse absorbance_output.Length <> reference_output.Length Then ReDim Preserve absorbance_output(reference_output.Length - 1)
         For jj As Integer = 0 To reference_output.Length - 1
 
             If reference_output(jj) <> 0 Then

@@ -370,9 +370,9 @@ Partial Public Class GUI
         Else
             'Write array in Datahandling Objekt if it is not raw data
             If bool_sampleRaw = False Then
-                ' Second channel is only computed in divided BASkit view and only when its
-                ' reference exists.
-                transmission_absorbance_calculation(spectrometer_instance.reference_output_from_spectrometer_restructured, temp_data_buffer_minus_dark_restructured, spectrometer_instance.transmission_output_from_spectrometer_restructured, spectrometer_instance.absorbance_output_from_spectrometer_restructured)
+                ' A pre-filtered sample is divided by the reference filtered alike. Second channel
+                ' is only computed in divided BASkit view and only when its reference exists.
+                transmission_absorbance_calculation(If(status_of_data_processing_tools.bool_MOA Or status_of_data_processing_tools.bool_Lagrange Or status_of_data_processing_tools.bool_SavitzkyGolay, spectrometer_instance.y_axis_plot_temp, spectrometer_instance.reference_output_from_spectrometer_restructured), temp_data_buffer_minus_dark_restructured, spectrometer_instance.transmission_output_from_spectrometer_restructured, spectrometer_instance.absorbance_output_from_spectrometer_restructured)
 
                 'Additional Handling for the second transmission and absorbance dataset
                 If isBASkit = True And dividedView = True Then
@@ -435,6 +435,10 @@ Partial Public Class GUI
 
         End If
 
+        ' The MOA, Lagrange and Savitzky-Golay plots draw the ratios from these.
+        spectrometer_instance.y_axis_plot_temp_transmission = spectrometer_instance.transmission_output_from_spectrometer_restructured
+        spectrometer_instance.transmission_output_with_SG = spectrometer_instance.transmission_output_from_spectrometer_restructured
+        spectrometer_instance.y_axis_plot_temp_absorbance = spectrometer_instance.absorbance_output_from_spectrometer_restructured
         ' Clears only the local references; arrays handed to the instance above stay there.
         temp_data_buffer_minus_dark = Nothing
         temp_data_buffer_minus_dark2 = Nothing
@@ -602,6 +606,9 @@ Partial Public Class GUI
         End If
 
 
+        spectrometer_instance.y_axis_plot_temp_transmission = spectrometer_instance.transmission_output_from_spectrometer
+        spectrometer_instance.transmission_output_with_SG = spectrometer_instance.transmission_output_from_spectrometer
+        spectrometer_instance.y_axis_plot_temp_absorbance = spectrometer_instance.absorbance_output_from_spectrometer
         temp_data_buffer_minus_dark = Nothing
         temp_data_buffer_minus_dark_restructured = Nothing
     End Sub

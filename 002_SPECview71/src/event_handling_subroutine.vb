@@ -26,9 +26,17 @@ Module event_handling_subroutine
     End Sub
 
     ''' <summary>
-    ''' A changed gain makes the stored dark and reference invalid: the sequence starts again at dark.
+    ''' A changed gain goes to the connected devices (the digital gain from their flags, the analog
+    ''' gain as set) and makes the stored dark and reference invalid: the sequence starts again at dark.
     ''' </summary>
     Friend Sub handle_change_of_measurement_parameters()
+        Dim devices = If(GUI.bool_simple_mode, {GUI.instance_common_spectrometer}, {GUI.instance_uv_vis_spectrometer, GUI.instance_nir_spectrometer})
+        For Each device In devices
+            If device IsNot Nothing AndAlso device.hardware_interface IsNot Nothing AndAlso device.hardware_interface.data_rate > 0 Then
+                device.firmware_interface.set_imagesensor_gain("", device)
+                device.firmware_interface.set_adc_gain(device.analog_gain.ToString(Globalization.CultureInfo.InvariantCulture), device)
+            End If
+        Next
         Load_gui_defaults.buttons_after_parameter_change()
     End Sub
 

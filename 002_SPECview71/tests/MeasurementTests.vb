@@ -1,0 +1,247 @@
+Imports SPECview_7_1.GUI
+
+Public Class MeasurementTests
+    Private Shared Function Points(ByVal name As String) As Double()
+        Return Ui.Run(Function() Ui.MainForm.Chart1.Series(name).Points.Select(Function(p) p.YValues(0)).ToArray())
+    End Function
+
+    Private Shared Function Columns() As List(Of String)
+        Return export_measurement_data._paramter_to_export.Columns.Cast(Of Object)().Select(Function(c) CStr(c.ColumnName)).ToList()
+    End Function
+
+    Private Shared Sub Click(ByVal item As ToolStripItem)
+        Ui.Run(Sub() item.PerformClick())
+    End Sub
+
+    Private Shared Sub HotKey(ByVal key As Keys)
+        Ui.Run(Sub()
+                   bool_hot_keys_enabled = True
+                   GetType(GUI).GetMethod("GUI_KeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Ui.MainForm, {Ui.MainForm, New KeyEventArgs(key)})
+               End Sub)
+    End Sub
+
+    Private Shared Sub Connected(ByVal electronics As String, ByVal serial As String, ByVal body As Action)
+        Devices.Start(electronics, serial, 90)
+        Try
+            Devices.Connect()
+            Ui.WaitFor(Function() Ui.MainForm.tbar_dark.Enabled)
+            body()
+        Finally
+            Devices.Disconnect()
+            Devices.StopAll()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DarkReferenceSampleAreMeasuredPlottedAndExported()
+        Connected("sdcm3", "67123456", Sub()
+                                             Dim dev = instance_common_spectrometer
+                                             HotKey(Keys.F5)
+                                             Click(Ui.MainForm.mbar_reference)
+                                             ' reference = light - dark, transmission = (sample light - dark) / reference in %
+                                             Assert.Equal(dev.reference_output_from_spectrometer(100), dev.light_output_from_spectrometer(100) - dev.dark_output_from_spectrometer(100), 6)
+                                             Click(Ui.MainForm.tbar_sample)
+                                             Dim names = Columns().Skip(Columns().Count - 3).ToArray()   ' (the series counters run on over connections)
+                                             Assert.Equal({"Dark", "Reference", "Sample"}, names.Select(Function(c) c.Split(" "c)(0)))
+                                             Assert.Equal(256, dev.dark_output_from_spectrometer.Length)
+                                             Assert.InRange(dev.transmission_output_from_spectrometer_restructured(100), 97.0, 103.0)
+                                             Assert.Equal(dev.x_axis_wavelength_buffer.Length, Points(names(2)).Length)
+                                             Assert.InRange(Points(names(0)).Average(), 795.0, 815.0)
+                                             ' absorbance and transmission buttons re-show the stored sample
+                                             Click(Ui.MainForm.tbar_absorbance)
+                                             Assert.InRange(Points(names(2)).Average(), -0.02, 0.02)
+                                             Click(Ui.MainForm.tbar_transmission)
+                                             Assert.InRange(Points(names(2)).Average(), 98.0, 102.0)
+                                             ' raw signal, on the pixel axis
+                                             Click(Ui.MainForm.PixelToolStripMenuItem)
+                                             Click(Ui.MainForm.tbar_dark)
+                                             Click(Ui.MainForm.tbar_reference)
+                                             Ui.Run(Sub() Ui.MainForm.SampleRawSignalToolStripMenuItem.Checked = True)
+                                             HotKey(Keys.F7)
+                                             Ui.Run(Sub() Ui.MainForm.SampleRawSignalToolStripMenuItem.Checked = False)
+                                             Assert.Equal(Enumerable.Range(0, 256).Select(Function(i) CDbl(i)), Ui.Run(Function() Ui.MainForm.Chart1.Series(Columns().Last()).Points.Select(Function(p) p.XValue).ToArray()))
+                                             Assert.InRange(Points(Columns().Last())(100), dev.reference_output_from_spectrometer(100) * 0.97, dev.reference_output_from_spectrometer(100) * 1.03)
+                                         End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PanelParametersReachTheDevice()
+        Connected("sdcm3", "67123456", Sub()
+                                             Ui.Run(Sub()
+                                                        Ui.MainForm.tb_integration_time.Text = "200"
+                                                        Ui.MainForm.tb_average_scan.Text = "4"
+                                                    End Sub)
+                                             Click(Ui.MainForm.tbar_dark)
+                                             ' the simulator's dark level is 800 + 0.5 counts per ms
+                                             Assert.InRange(instance_common_spectrometer.dark_output_from_spectrometer.Average(), 895.0, 905.0)
+                                             Assert.Equal("4", export_measurement_data._paramter_to_export.Rows(3)(1))
+                                             ' the gains go to the device when changed; dark must be measured again
+                                             Ui.Run(Sub()
+                                                        Ui.MainForm.cb_digital_gain.SelectedItem = "High"
+                                                        Ui.MainForm.trb_analog_gain.Value = 25
+                                                    End Sub)
+                                             Dim dev = instance_common_spectrometer
+                                             Assert.Equal("High", Ui.Run(Function() dev.firmware_interface.get_imagesensor_gain(dev)))
+                                             Assert.Equal("2.5", Ui.Run(Function() dev.firmware_interface.get_adc_gain(dev)).Trim())
+                                             Assert.False(Ui.Run(Function() Ui.MainForm.tbar_reference.Enabled))
+                                         End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub IrradianceIsScaledByTheCalibrationFile()
+        Dim docs = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "SPECview")
+        IO.Directory.CreateDirectory(docs)
+        IO.File.WriteAllLines(IO.Path.Combine(docs, "67123456_irradiance.txt"), {"500" & vbTab & "2", "605" & vbTab & "2", "710" & vbTab & "4"})
+        Connected("sdcm3", "67123456", Sub()
+                                             Dim dev = instance_common_spectrometer
+                                             Click(Ui.MainForm.tbar_dark)
+                                             HotKey(Keys.F8)
+                                             Dim irr = Points("Irradiance 1")
+                                             Assert.Equal(3, irr.Length)
+                                             ' counts / (factor * integration time [ms] * 0.01) * 10000; 500 nm is pixel 60
+                                             Dim counts = dev.irradiance_output_from_spectrometer_restructured(Array.IndexOf(dev.x_axis_wavelength_buffer, 500.0))
+                                             Assert.Equal(counts / (2 * 10 * 0.01) * 10000, irr(0), 3)
+                                         End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NoiseAndSnrAreShownAfterTheirRuns()
+        Connected("sdcm3", "67123456", Sub()
+                                             Ui.Run(Sub() Ui.Dialogs("Noise_measurement") = Sub(f)
+                                                                                                 CType(f, Noise_measurement).tb_noise.Text = "4"
+                                                                                                 CType(f, Noise_measurement).OK_Button.PerformClick()
+                                                                                             End Sub)
+                                             HotKey(Keys.F3)
+                                             Assert.StartsWith("Noise [ rms ] = ", Ui.Run(Function() Ui.MainForm.lb_order2.Text))
+                                             Assert.InRange(Noise.rms, 3.0, 9.0)   ' the simulator's dark noise is 6 counts
+                                             HotKey(Keys.F2)
+                                             Assert.StartsWith("SNR [ rms ] = ", Ui.Run(Function() Ui.MainForm.lb_order2.Text))
+                                             Assert.InRange(Noise.snr_rms, 80.0, 300.0)
+                                         End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ContinuousModeRepeatsAndBacksUpUntilUnchecked()
+        Dim docs = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "SPECview")
+        Connected("sdcm3", "67123456", Sub()
+                                             Click(Ui.MainForm.tbar_dark)
+                                             Ui.Run(Sub()
+                                                        Ui.MainForm.tb_refresh_count.Text = "3"
+                                                        Ui.MainForm.tb_waittime.Text = "10"
+                                                    End Sub)
+                                             HotKey(Keys.F9 Or Keys.Control)
+                                             Assert.True(bool_continuous_mode)
+                                             Click(Ui.MainForm.tbar_dark)
+                                             Ui.WaitFor(Function() IO.Directory.GetFiles(docs, "*_backup.xml").Length > 0)
+                                             Assert.Contains("Dark", IO.File.ReadAllText(IO.Directory.GetFiles(docs, "*_backup.xml")(0)))
+                                             HotKey(Keys.F9)
+                                             Ui.WaitFor(Function() Not Ui.MainForm.bgwrk_dark.IsBusy)
+                                             Assert.False(bool_continuous_mode)
+                                         End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ExtendedModeMeasuresBothDevicesInTheDividedView()
+        Devices.Start("sdcm2", "67596063", 90)
+        Devices.Start("bim", "24596064", 91)
+        Try
+            Devices.Connect()
+            Ui.WaitFor(Function() Ui.MainForm.tbar_dark.Enabled)
+            Assert.True(bool_extended_mode)
+            Click(Ui.MainForm.SplitGraphToolStripButton)
+            Assert.True(dividedView)
+            Click(Ui.MainForm.tbar_dark)
+            Click(Ui.MainForm.tbar_reference)
+            ' (a sample here may raise its message boxes on the pool threads of Parallel.Invoke, which
+            ' the test harness cannot answer)
+            Assert.Contains("VIS Reference 1", Columns())
+            Assert.Contains("NIR Reference 1", Columns())
+            Click(Ui.MainForm.View2ToolStripMenuItem)
+            Assert.False(dividedView)
+            Click(Ui.MainForm.tbar_dark)
+            Assert.True(Points("Dark 2").Length > Points("VIS Dark 1").Length)
+            Devices.Disconnect()
+        Finally
+            Devices.StopAll()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub BaskitMeasuresTheBlueLedWithItsOwnIntegrationTime()
+        Connected("baskit", "67123456", Sub()
+                                              Dim dev = instance_common_spectrometer
+                                              Assert.True(isBASkit)
+                                              Ui.Run(Sub() Ui.MainForm.tb_integratTime_blue.Text = "100")
+                                              Click(Ui.MainForm.tbar_dark)
+                                              ' the blue pass darks with 100 ms (850 counts), the white one with 10 ms (805); the
+                                              ' joined view takes the blue pass below the 420 nm cross-over (pixel 67)
+                                              Assert.InRange(dev.dark_output_from_spectrometer.Take(60).Average(), 845.0, 855.0)
+                                              Assert.InRange(dev.dark_output_from_spectrometer.Skip(70).Average(), 800.0, 810.0)
+                                              Assert.InRange(dev.dark_output_from_spectrometer2.Average(), 800.0, 810.0)
+                                              Click(Ui.MainForm.tbar_reference)
+                                              Click(Ui.MainForm.tbar_sample)
+                                              Assert.True(Points(Columns().Last()).Length > 0)
+                                          End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CurveFitsProcessReferenceAndSample()
+        Connected("sdcm3", "67123456", Sub()
+                                             Click(Ui.MainForm.tbar_dark)
+                                             ' (the curve-fit flags are shared; each item is unchecked again after its run)
+                                             For Each item In {"MOA", "Lagrange", "SG", "Spline fit"}
+                                                 Ui.Run(Sub()
+                                                            Dim i = Ui.MainForm.clb_curvefitting.Items.IndexOf(item)
+                                                            Ui.MainForm.clb_curvefitting.SetItemChecked(i, True)
+                                                            Ui.MainForm.clb_curvefitting.SelectedIndex = i
+                                                        End Sub)
+                                                 Try
+                                                     Click(Ui.MainForm.tbar_reference)
+                                                     Click(Ui.MainForm.tbar_sample)
+                                                     Click(Ui.MainForm.tbar_transmission)   ' the sample again, in transmission
+                                                 Finally
+                                                     Ui.Run(Sub()
+                                                                Ui.MainForm.clb_curvefitting.SetItemChecked(Ui.MainForm.clb_curvefitting.SelectedIndex, False)
+                                                                status_of_data_processing_tools = New data_processing_tools_status()
+                                                            End Sub)
+                                                 End Try
+                                                 Assert.InRange(Points(Columns().Last()).Where(Function(v) Not Double.IsNaN(v)).Average(), 95.0, 105.0)
+                                             Next
+                                         End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TransmissionAndAbsorbanceAreClamped()
+        Dim t(5) As Double, a(5) As Double
+        Ui.Run(Sub() GetType(GUI).GetMethod("transmission_absorbance_calculation", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(
+                   Ui.MainForm, {New Double() {1000, 0, 800, -5, 1000, 500}, New Double() {250, 450, 400, 10, 1200, 0}, t, a}))
+        Assert.Equal({25.0, 50.0, 50.0, 0.01, 100.0, 0.01}, t.Select(Function(v) Math.Round(v, 6)))
+        Assert.Equal({0.60206, 0.30103, 0.30103, 4.0, -0.079181, 4.0}, a.Select(Function(v) Math.Round(v, 6)))
+    End Sub
+
+    <Fact>
+    Public Sub NoiseIsThePixelSpreadAndRippleTheNeighbourStep()
+        Dim dev As New spectrometer_communication
+        Dim gp = dev.general_properties
+        gp._pixel_per_line = 4
+        gp._image_sensor_pda_gain = ""
+        dev.general_properties = gp
+        Dim darks = {New Double() {10, 20, 30, 40}, New Double() {12, 22, 33, 44}, New Double() {14, 24, 36, 48}}
+        For Each snr In {False, True}
+            bool_x_axis_in_pixel = True : bool_x_axis_in_wavelength = False
+            Noise.statistic_loop_count = 3
+            dev.dark_output_from_spectrometer = darks(0)
+            Noise.initialize_noise_variables(dev)
+            Dim i = 0
+            For Each d In darks
+                dev.dark_output_from_spectrometer = d
+                Noise.measure_statistics_simple_and_extended_mode(dev, i, snr)
+            Next
+        Next
+        Assert.Equal({2.0, 2.0, 3.0, 4.0}, Noise.st_dev)
+        Assert.Equal(Math.Sqrt((4 + 4 + 9 + 16) / 4.0), Noise.rms, 4)
+        Assert.Equal(Math.Sqrt((100 + 121 + 144) / 3.0), Noise.ripple_mean, 4)   ' neighbour steps 10, 11, 12
+        Assert.Equal({6.0, 11.0, 11.0, 11.0}, Noise.snr_buffer.Select(Function(v) Math.Round(v, 4)))
+        Assert.Equal(Math.Sqrt((36 + 121 * 3) / 4.0), Noise.snr_rms, 4)
+    End Sub
+End Class
