@@ -39,7 +39,7 @@ case "${1:-test}" in
     for class in $(cd 002_SPECview71/tests && ls *Tests.vb | sed 's/\.vb$//'); do
       out=$(mktemp)
       HOME=$(mktemp -d) LD_PRELOAD=$PWD/stubs/ptyioctl/libptyioctl.so timeout 900 xvfb-run -a mono "$xunit" \
-        002_SPECview71/tests/bin/Debug/net48/SPECview71.Tests.dll -parallel none -noshadow -class "SPECview71.Tests.$class" 2>&1 | tee "$out" || true
+        002_SPECview71/tests/bin/Debug/net48/SPECview71.Tests.dll -parallel none -noshadow -verbose -class "SPECview71.Tests.$class" 2>&1 | tee "$out" || true
       grep -q "Finished: *SPECview71.Tests" "$out" && ! grep -q "\[FAIL\]" "$out" || { echo "$class failed"; exit 1; }
     done
     ;;
