@@ -87,6 +87,45 @@ Public Class MeasurementTests
                                          End Sub)
     End Sub
 
+    ''' <summary>The next input box gets this text and OK (under Mono an InputBox is a plain Form).</summary>
+    Private Shared Sub Typed(ByVal text As String)
+        Ui.Run(Sub() Ui.Dialogs("Form") = Sub(f)
+                                              f.Controls.OfType(Of TextBox)().First().Text = text
+                                              CType(f.AcceptButton, Button).PerformClick()
+                                          End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DataTransferAndContinuousModeSettingsReachTheDeviceAndTheTimers()
+        Try
+            Connected("sdcm3", "67123456", Sub()
+                                                 Dim dev = instance_common_spectrometer
+                                                 Typed("250")
+                                                 Click(Ui.MainForm.mbar_scan_delay)
+                                                 Assert.Equal(250, dev.general_properties._scan_delay)
+                                                 Assert.Contains("250", Ui.Run(Function() dev.firmware_interface.get_scan_delay(dev)))
+                                                 Typed("7")
+                                                 Click(Ui.MainForm.tbar_pooling_delay)
+                                                 Typed("x")
+                                                 Click(Ui.MainForm.tbar_pooling_delay)
+                                                 Assert.Equal(7, dev.hardware_interface.COM_Pooling_delay)
+                                                 Assert.Contains(Ui.Shown, Function(m) m.Contains("Value is not a valid integer"))
+                                                 Ui.Run(Sub() Ui.Dialogs("timing_control") = Sub(f)
+                                                                                                 CType(f, timing_control).tb_lamp_pre_heat.Text = "100"
+                                                                                                 CType(f, timing_control).tb_time_interval.Text = "20"
+                                                                                                 CType(f, timing_control).OK_Button.PerformClick()
+                                                                                             End Sub)
+                                                 Click(Ui.MainForm.tbar_continuous_settings)
+                                                 Assert.Equal({100L, 20L}, {LED_heating_time, delta_T_time})
+                                             End Sub)
+        Finally
+            Ui.Run(Sub()
+                       Ui.Dialogs.Remove("Form")
+                       Ui.Dialogs.Remove("timing_control")
+                   End Sub)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub IrradianceIsScaledByTheCalibrationFile()
         Dim docs = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "SPECview")
@@ -150,7 +189,14 @@ Public Class MeasurementTests
             Assert.True(bool_extended_mode)
             Click(Ui.MainForm.SplitGraphToolStripButton)
             Assert.True(dividedView)
+            ' with UV/VIS as master the NIR device measures with its settings
+            Ui.Run(Sub()
+                       Ui.MainForm.rb_uv_vis_master.Checked = True
+                       Ui.MainForm.tb_integration_time_uv.Text = "40"
+                   End Sub)
+            Assert.Equal("40", Ui.Run(Function() Ui.MainForm.tb_integration_time_nir.Text))
             Click(Ui.MainForm.tbar_dark)
+            Assert.InRange(instance_nir_spectrometer.dark_output_from_spectrometer.Average(), 815.0, 825.0)
             Click(Ui.MainForm.tbar_reference)
             ' (a sample here may raise its message boxes on the pool threads of Parallel.Invoke, which
             ' the test harness cannot answer)
@@ -160,6 +206,13 @@ Public Class MeasurementTests
             Assert.False(dividedView)
             Click(Ui.MainForm.tbar_dark)
             Assert.True(Points("Dark 2").Length > Points("VIS Dark 1").Length)
+            ' the joined curve takes UV/VIS up to the cut-off wavelength (950 nm at start), NIR from there
+            Typed("1000")
+            Click(Ui.MainForm.tbar_cutoff_wavelength)
+            Ui.Run(Sub() Ui.Dialogs.Remove("Form"))
+            Click(Ui.MainForm.tbar_dark)
+            Dim x = Ui.Run(Function() Ui.MainForm.Chart1.Series(Columns().Last()).Points.Select(Function(p) p.XValue).ToArray())
+            Assert.InRange(x.Where(Function(v) v < 1050).Max(), 951.0, 1000.0)   ' (NIR from 1080 nm)
             Devices.Disconnect()
         Finally
             Devices.StopAll()
