@@ -111,7 +111,7 @@ Public NotInheritable Class Ui
                 Dim buttons = CType(f.GetType().GetField("buttons", flags).GetValue(f), Button()).Where(Function(b) b IsNot Nothing).ToList()
                 Dim pick = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = Answer)
                 If pick Is Nothing Then pick = buttons.FirstOrDefault()
-                main.BeginInvoke(New Action(Sub() If pick IsNot Nothing Then pick.PerformClick() Else f.Close()))
+                f.BeginInvoke(New Action(Sub() If pick IsNot Nothing Then pick.PerformClick() Else f.Close()))   ' on the thread that shows it
             End If
         Next
     End Sub
