@@ -93,6 +93,13 @@ Public Class Temperature_control
 
                 GUI.tb_temperature_result.Visible = False
             ElseIf cb_temp_readout_on.CheckState = CheckState.Checked Then
+                ' The flags are set before a new thread starts, which would otherwise stop at once on
+                ' the OFF flag of an earlier readout.
+                GUI.bool_timed_temperature_possible = True
+                GUI.bool_Temperature_reading_OFF = False
+                GUI.mre_temperature.Set()
+
+                GUI.bool_timed_temperature_measurement_resume = True
                 'no thread was running 
                 If GUI.thread_temperature_measurement.IsAlive = False Then
 
@@ -104,11 +111,6 @@ Public Class Temperature_control
                     GUI.thread_temperature_measurement.Start()
                 End If
 
-                GUI.bool_timed_temperature_possible = True
-                GUI.bool_Temperature_reading_OFF = False
-                GUI.mre_temperature.Set()
-
-                GUI.bool_timed_temperature_measurement_resume = True
                 GUI.tb_temperature_result.Visible = True
             End If
         Else
