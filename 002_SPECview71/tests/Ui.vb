@@ -17,8 +17,6 @@ Public NotInheritable Class Ui
     Public Shared ReadOnly Dialogs As New Dictionary(Of String, Action(Of Form))   ' set on the UI thread (Ui.Run)
     Private Shared ReadOnly handled As New HashSet(Of Form)
     Private Shared main As Form
-    Private Shared stuck As Threading.Timer
-    Private Shared ReadOnly waiting As New HashSet(Of Form)
 
     Shared Sub New()
         ' The program's own start has a base directory that ends in a separator, which it appends file
@@ -44,7 +42,6 @@ Public NotInheritable Class Ui
                                    AddHandler timer.Tick, AddressOf AnswerDialogs
                                    timer.Start()
                                End Sub))
-        stuck = New Threading.Timer(AddressOf AnswerStuckMessageBoxes, Nothing, 100, 100)
         Thread.Sleep(500)
         SyncLock Shown
             AtStart.AddRange(Shown)
@@ -93,54 +90,29 @@ Public NotInheritable Class Ui
         Dim onHide As EventHandler = Nothing
         onHide = Sub(s, e)
                      If f.Visible Then Return
-                     SyncLock handled
-                         handled.Remove(f)
-                     End SyncLock
+                     handled.Remove(f)
                      RemoveHandler f.VisibleChanged, onHide
                  End Sub
         AddHandler f.VisibleChanged, onHide
     End Sub
 
     Private Shared Sub AnswerDialogs(ByVal sender As Object, ByVal e As EventArgs)
-        SyncLock handled
-            handled.RemoveWhere(Function(f) Not f.Visible)   ' a default-instance dialog opens again as the same form
-            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                Dim name As String = f.GetType().Name
-                If Dialogs.ContainsKey(name) AndAlso f.Visible AndAlso handled.Add(f) Then
-                    ForgetWhenHidden(f)
-                    main.BeginInvoke(New Action(Sub() Dialogs(name)(f)))
-                ElseIf name = "MessageBoxForm" AndAlso handled.Add(f) Then
-                    AnswerMessageBox(f)
-                End If
-            Next
-        End SyncLock
-    End Sub
-
-    ''' <summary>
-    ''' A message box that a pool thread shows while the UI thread waits for it is answered from a timer
-    ''' thread, once the UI thread's timer has left it unanswered for a tick.
-    ''' </summary>
-    Private Shared Sub AnswerStuckMessageBoxes(ByVal state As Object)
-        Try
-            For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                If f.GetType().Name <> "MessageBoxForm" OrElse Not f.Visible OrElse Not f.IsHandleCreated OrElse waiting.Add(f) Then Continue For
-                SyncLock handled
-                    If handled.Add(f) Then AnswerMessageBox(f)
+        handled.RemoveWhere(Function(f) Not f.Visible)   ' a default-instance dialog opens again as the same form
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            Dim name As String = f.GetType().Name
+            If Dialogs.ContainsKey(name) AndAlso f.Visible AndAlso handled.Add(f) Then
+                ForgetWhenHidden(f)
+                main.BeginInvoke(New Action(Sub() Dialogs(name)(f)))
+            ElseIf name = "MessageBoxForm" AndAlso handled.Add(f) Then
+                Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                SyncLock Shown
+                    Shown.Add(f.Text & ": " & CStr(f.GetType().GetField("msgbox_text", flags).GetValue(f)))
                 End SyncLock
-            Next
-        Catch ex As Exception   ' the form list changed while read: the next tick looks again
-        End Try
-    End Sub
-
-    ''' <summary>Presses the button named in Answer (else the first one) on the thread that shows the box.</summary>
-    Private Shared Sub AnswerMessageBox(ByVal f As Form)
-        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        SyncLock Shown
-            Shown.Add(f.Text & ": " & CStr(f.GetType().GetField("msgbox_text", flags).GetValue(f)))
-        End SyncLock
-        Dim buttons = CType(f.GetType().GetField("buttons", flags).GetValue(f), Button()).Where(Function(b) b IsNot Nothing).ToList()
-        Dim pick = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = Answer)
-        If pick Is Nothing Then pick = buttons.FirstOrDefault()
-        f.BeginInvoke(New Action(Sub() If pick IsNot Nothing Then pick.PerformClick() Else f.Close()))
+                Dim buttons = CType(f.GetType().GetField("buttons", flags).GetValue(f), Button()).Where(Function(b) b IsNot Nothing).ToList()
+                Dim pick = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = Answer)
+                If pick Is Nothing Then pick = buttons.FirstOrDefault()
+                main.BeginInvoke(New Action(Sub() If pick IsNot Nothing Then pick.PerformClick() Else f.Close()))
+            End If
+        Next
     End Sub
 End Class
