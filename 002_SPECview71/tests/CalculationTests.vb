@@ -40,18 +40,23 @@ Public Class CalculationTests
                End Sub)
     End Sub
 
-    ' Acts in a dialog of that type when it opens.
-    Private Shared Sub OnDialog(ByVal type As String, ByVal act As Action(Of Form))
-        Ui.Run(Sub() Ui.Dialogs(type) = act)
-    End Sub
-
     ' The series list of the calculation jobs: checks the named curve, OK.
     Private Shared Sub PickSeries(ByVal name As String)
-        OnDialog("gauss_list_series", Sub(f)
-                                          Dim d = CType(f, gauss_list_series)
-                                          d.cb_graph_list.SetItemChecked(d.cb_graph_list.Items.IndexOf(name), True)
-                                          d.OK_Button.PerformClick()
-                                      End Sub)
+        Ui.Once("gauss_list_series", Sub(f)
+                                            Dim d = CType(f, gauss_list_series)
+                                            d.cb_graph_list.SetItemChecked(d.cb_graph_list.Items.IndexOf(name), True)
+                                            d.OK_Button.PerformClick()
+                                        End Sub)
+    End Sub
+
+    ' Settings → Curve fit settings → GDC: iterations, slit width, smoothing algorithm and width, OK.
+    Private Shared Sub GdcSettings(ByVal iterations As String, ByVal slit As String, ByVal algorithm As String, ByVal width As String)
+        Ui.Once("GDC_settings_dialog", Sub(f)
+                                           Dim d = CType(f, GDC_settings_dialog)
+                                           d.tb_iter.Text = iterations : d.tb_slit_width.Text = slit : d.tb_smooth_algo.Text = algorithm : d.tb_smooth_width.Text = width
+                                           d.OK_Button.PerformClick()
+                                       End Sub)
+        Ui.Run(Sub() Ui.MainForm.tbar_gdc_settings.PerformClick())
     End Sub
 
     Private Shared Function Points(ByVal name As String) As Double()
@@ -73,11 +78,11 @@ Public Class CalculationTests
         PlotKnown("Known", x, Gauss(x, 40.3, 8, 1000))
         PickSeries("Known")
         Dim shown As String() = Nothing
-        OnDialog("gauss_fit_results", Sub(f)
-                                          Dim d = CType(f, gauss_fit_results)
-                                          shown = {d.tb_sub_pixel.Text, d.tb_fwhm.Text, d.tb_area.Text}
-                                          d.OK_Button.PerformClick()
-                                      End Sub)
+        Ui.Once("gauss_fit_results", Sub(f)
+                                            Dim d = CType(f, gauss_fit_results)
+                                            shown = {d.tb_sub_pixel.Text, d.tb_fwhm.Text, d.tb_area.Text}
+                                            d.OK_Button.PerformClick()
+                                        End Sub)
         Ui.Run(Sub() Ui.MainForm.tbar_gauss.PerformClick())
         Ui.WaitFor(Function() shown IsNot Nothing)
         Assert.Equal(40.3, Double.Parse(shown(0)), 1)
@@ -90,12 +95,7 @@ Public Class CalculationTests
 
     <Fact>
     Public Sub GdcWithItsSettingsSharpensTwoOverlappingPeaks()
-        OnDialog("GDC_settings_dialog", Sub(f)
-                                            Dim d = CType(f, GDC_settings_dialog)
-                                            d.tb_iter.Text = "50" : d.tb_slit_width.Text = "6" : d.tb_smooth_algo.Text = "2" : d.tb_smooth_width.Text = "3"
-                                            d.OK_Button.PerformClick()
-                                        End Sub)
-        Ui.Run(Sub() Ui.MainForm.tbar_gdc_settings.PerformClick())
+        GdcSettings("50", "6", "2", "3")
         Assert.Equal(50, Ui.Run(Function() Ui.MainForm.iGDC_iter))
         Dim x = Axis(100)
         Dim y = Gauss(x, 45, 8, 1000).Zip(Gauss(x, 55, 8, 1000), Function(a, b) a + b + 10).ToArray()
@@ -111,11 +111,11 @@ Public Class CalculationTests
     <Fact>
     Public Sub FirstAndSecondDerivativeWithTheWindowOfTheSettings()
         Device.Ensure()
-        OnDialog("diff_settings", Sub(f)
-                                      Dim d = CType(f, diff_settings)
-                                      d.cmb_window.SelectedIndex = 1
-                                      d.OK_Button.PerformClick()
-                                  End Sub)
+        Ui.Once("diff_settings", Sub(f)
+                                        Dim d = CType(f, diff_settings)
+                                        d.cmb_window.SelectedIndex = 1
+                                        d.OK_Button.PerformClick()
+                                    End Sub)
         Ui.Run(Sub() Ui.MainForm.tbar_diff_settings.PerformClick())
         Assert.Equal(5, differentiation_window_size)
         Dim x = Axis(21)
@@ -133,11 +133,11 @@ Public Class CalculationTests
 
     <Fact>
     Public Sub PeakDetectionOnMarksThePeaksAndOffRemovesThem()
-        OnDialog("peak", Sub(f)
-                             Dim d = CType(f, peak)
-                             d.tb_sigma.Text = "0.3" : d.tb_sigma_to_avg.Text = "0.3" : d.tb_smoothing_width.Text = "5"
-                             d.OK_Button.PerformClick()
-                         End Sub)
+        Ui.Once("peak", Sub(f)
+                               Dim d = CType(f, peak)
+                               d.tb_sigma.Text = "0.3" : d.tb_sigma_to_avg.Text = "0.3" : d.tb_smoothing_width.Text = "5"
+                               d.OK_Button.PerformClick()
+                           End Sub)
         Ui.Run(Sub() Ui.MainForm.SettingsToolStripMenuItem.PerformClick())
         Assert.Equal(5.0F, peak_smoothing_wd)
         Dim x = Axis(100)
@@ -153,12 +153,7 @@ Public Class CalculationTests
     End Sub
     <Fact>
     Public Sub GdcReportsAFailedSmoothingCall()
-        OnDialog("GDC_settings_dialog", Sub(f)
-                                            Dim d = CType(f, GDC_settings_dialog)
-                                            d.tb_iter.Text = "5" : d.tb_slit_width.Text = "3" : d.tb_smooth_algo.Text = "2" : d.tb_smooth_width.Text = "500"
-                                            d.OK_Button.PerformClick()
-                                        End Sub)
-        Ui.Run(Sub() Ui.MainForm.tbar_gdc_settings.PerformClick())
+        GdcSettings("5", "3", "2", "500")
         Dim x = Axis(100)
         PlotKnown("Known", x, Gauss(x, 50, 8, 1000))
         PickSeries("Known")
@@ -204,13 +199,13 @@ Public Class CalculationTests
     <Fact>
     Public Sub Sc30tSettingsTakeAlpha2DirectlyAndTheMainWindowBoxPassesItOn()
         Device.Ensure()
-        OnDialog("SC30T_settings", Sub(f)
-                                       Dim d = CType(f, SC30T_settings)
-                                       d.AlphaDirectRadioButton2.Checked = True
-                                       d.AlphaTextBox4.Text = "0,25"
-                                       d.A2ViewCheckBox.Checked = True
-                                       d.OKButton1.PerformClick()
-                                   End Sub)
+        Ui.Once("SC30T_settings", Sub(f)
+                                         Dim d = CType(f, SC30T_settings)
+                                         d.AlphaDirectRadioButton2.Checked = True
+                                         d.AlphaTextBox4.Text = "0,25"
+                                         d.A2ViewCheckBox.Checked = True
+                                         d.OKButton1.PerformClick()
+                                     End Sub)
         Ui.Run(Sub() Ui.MainForm.SC30TSettingsToolStripMenuItem.PerformClick())
         Assert.Equal(0.25F, sc30T_alpha2)
         Assert.True(Ui.Run(Function() Ui.MainForm.A2TextBox.Visible))
@@ -245,15 +240,15 @@ Public Class CalculationTests
         IO.File.WriteAllLines(file, {"h" & vbTab & "Ref" & vbTab}.Concat(Enumerable.Repeat("-", 14)).Concat({"X" & vbTab & "Y" & vbTab}).
                               Concat(x.Select(Function(v, i) v.ToString(Globalization.CultureInfo.InvariantCulture) & vbTab & (0.9 * t(i)).ToString(Globalization.CultureInfo.InvariantCulture) & vbTab)))
         Dim alpha As String = "", note As String = ""
-        OnDialog("SC30T_settings", Sub(f)
-                                       Dim d = CType(f, SC30T_settings)
-                                       d.refSampleTextBox.Text = file
-                                       d.MinAlphaTextBox1.Text = "0" : d.MaxAlphaTextBox2.Text = "20" : d.StepsizeTextBox3.Text = "0.1"
-                                       d.calctypeComboBox.SelectedIndex = 0
-                                       d.calcAlphaButton.PerformClick()
-                                       alpha = d.AlphaTextBox4.Text : note = d.noteCalcAlpaLb.Text
-                                       d.CancelButton2.PerformClick()
-                                   End Sub)
+        Ui.Once("SC30T_settings", Sub(f)
+                                         Dim d = CType(f, SC30T_settings)
+                                         d.refSampleTextBox.Text = file
+                                         d.MinAlphaTextBox1.Text = "0" : d.MaxAlphaTextBox2.Text = "20" : d.StepsizeTextBox3.Text = "0.1"
+                                         d.calctypeComboBox.SelectedIndex = 0
+                                         d.calcAlphaButton.PerformClick()
+                                         alpha = d.AlphaTextBox4.Text : note = d.noteCalcAlpaLb.Text
+                                         d.CancelButton2.PerformClick()
+                                     End Sub)
         Try
             Ui.Run(Sub() Ui.MainForm.SC30TSettingsToolStripMenuItem.PerformClick())
         Finally
@@ -268,14 +263,14 @@ Public Class CalculationTests
         Device.Ensure()
         Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "A_new_" & Process.GetCurrentProcess().Id & ".txt")
         IO.File.Copy(AppDomain.CurrentDomain.BaseDirectory & "Amatrix_31x31.txt", file, True)
-        OnDialog("SC30T_settings", Sub(f)
-                                       Dim d = CType(f, SC30T_settings)
-                                       d.SC30T_Amat_RadioButton.Checked = True
-                                       d.AMatrixTB.Text = file
-                                       d.startWaveTextBox.Text = "400" : d.endWaveTextBox.Text = "700"
-                                       d.detectorComboBox1.SelectedIndex = 0
-                                       d.OKButton1.PerformClick()
-                                   End Sub)
+        Ui.Once("SC30T_settings", Sub(f)
+                                         Dim d = CType(f, SC30T_settings)
+                                         d.SC30T_Amat_RadioButton.Checked = True
+                                         d.AMatrixTB.Text = file
+                                         d.startWaveTextBox.Text = "400" : d.endWaveTextBox.Text = "700"
+                                         d.detectorComboBox1.SelectedIndex = 0
+                                         d.OKButton1.PerformClick()
+                                     End Sub)
         Try
             Ui.Run(Sub() Ui.MainForm.SC30TSettingsToolStripMenuItem.PerformClick())
             Assert.Equal(IO.Path.GetFileName(file), SC30TSet.Default.AMatrixName)
@@ -328,11 +323,11 @@ Public Class CalculationTests
             Dim common = Function() Ui.MainForm.instance_common_spectrometer
             Assert.Equal(62, Ui.Run(Function() common().SC30_dataset.GetLength(0)))
             Assert.True(Ui.Run(Function() Ui.MainForm.clb_curvefitting.GetItemChecked(4)))
-            OnDialog("SC30_settings", Sub(f)
-                                          Dim d = CType(f, SC30_settings)
-                                          d.tb_col_width.Text = "3" : d.tb_iteration.Text = "4" : d.tb_corr_factor.Text = "1"
-                                          d.OK_Button.PerformClick()
-                                      End Sub)
+            Ui.Once("SC30_settings", Sub(f)
+                                            Dim d = CType(f, SC30_settings)
+                                            d.tb_col_width.Text = "3" : d.tb_iteration.Text = "4" : d.tb_corr_factor.Text = "1"
+                                            d.OK_Button.PerformClick()
+                                        End Sub)
             Ui.Run(Sub() Ui.MainForm.SC30SettingsToolStripMenuItem.PerformClick())
             Assert.Equal(4, sc30_dia_iteration)
             Ui.Run(Sub() Ui.MainForm.tbar_dark.PerformClick())

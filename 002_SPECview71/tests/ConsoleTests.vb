@@ -37,17 +37,6 @@ Public Class ConsoleTests
     End Sub
 
     ''' <summary>
-    ''' The next file dialog (Mono's CommonDialog+DialogForm) takes this file name and is confirmed.
-    ''' </summary>
-    Private Shared Sub AnswerFileDialog(ByVal path As String)
-        Ui.Run(Sub() Ui.Dialogs("DialogForm") = Sub(f)
-                                                    Dim owner = f.GetType().GetField("owner", Hidden).GetValue(f)
-                                                    CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(owner), ComboBox).Text = path
-                                                    CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(owner), Button).PerformClick()
-                                                End Sub)
-    End Sub
-
-    ''' <summary>
     ''' Sends one command with the chosen line end and waits until its answer has been shown.
     ''' </summary>
     Private Shared Sub Send(ByVal command As String)
@@ -130,12 +119,12 @@ Public Class ConsoleTests
                        Con.cmb_block_delay.SelectedItem = "500"
                    End Sub)
             Dim saved = Settings()
-            AnswerFileDialog(file)
+            Ui.AnswerFile(file)
             Ui.Run(Sub() Con.mbar_save_config.PerformClick())
             CloseConsole()
             OpenConsole()
             Assert.NotEqual(saved, Settings())
-            AnswerFileDialog(file)
+            Ui.AnswerFile(file)
             Ui.Run(Sub() Con.mbar_load_config.PerformClick())
             Assert.Equal(saved, Settings())
         Finally
@@ -151,7 +140,7 @@ Public Class ConsoleTests
         SyncLock Ui.Shown : Ui.Shown.Clear() : End SyncLock
         Try
             OpenConsole()
-            AnswerFileDialog(file)
+            Ui.AnswerFile(file)
             Ui.Run(Sub() Con.mbar_load_config.PerformClick())
             Assert.Equal("57600 8 None 1 None 4 2 5000 5000 100", Settings())
             Assert.Equal("Add", Ui.Run(Function() Con.cmb_baud.Items(Con.cmb_baud.Items.Count - 1)))
@@ -199,19 +188,18 @@ Public Class ConsoleTests
                                                                    d.tb_def.Text = m(1)
                                                                    d.OK_Button.PerformClick()
                                                                End Sub
-                           SPECview_7_1.My.MyProject.Forms.input_new_macro_cmd = Nothing   ' a new dialog: the harness answers each form once
                            Mac.cmb_macro_cmd.SelectedItem = "Add"
                        End Sub)
             Next
             Dim made = Macro()
             Assert.Equal({"*vers?", "*para:pixel?", "Add", "firmware", "pixels"}, made)
-            AnswerFileDialog(file)
+            Ui.AnswerFile(file)
             Ui.Run(Sub()
                        Mac.bt_macro_save.PerformClick()
                        Mac.Close()
                        Con.mbar_macro.PerformClick()
                    End Sub)
-            AnswerFileDialog(file)
+            Ui.AnswerFile(file)
             Ui.Run(Sub() Mac.bt_macro_load.PerformClick())
             Assert.Equal(made, Macro())
             Ui.Run(Sub() Mac.bt_send_all.PerformClick())
@@ -245,8 +233,6 @@ Public Class ConsoleTests
     Public Sub HelpMenusShowTheHotkeyTableAboutBoxesAndAsciiTable()
         Dim abouts As New List(Of String)
         Ui.Run(Sub()
-                   SPECview_7_1.My.MyProject.Forms.AboutBox1 = Nothing          ' new dialogs: the harness answers each form once
-                   SPECview_7_1.My.MyProject.Forms.About_console = Nothing
                    Ui.Dialogs("AboutBox1") = Sub(f)
                                                  abouts.Add(f.Text)
                                                  CType(f, AboutBox1).OKButton.PerformClick()
@@ -285,7 +271,7 @@ Public Class ConsoleTests
         Devices.Start("sdcm3", "67123456", 90)
         Try
             OpenConsole("/dev/ttyUSB90")
-            AnswerFileDialog(file)
+            Ui.AnswerFile(file)
             Ui.Run(Sub() Con.bt_send_file.PerformClick())
             WaitForReply()
             Assert.StartsWith("256", Views()(0))

@@ -16,6 +16,22 @@ Public Module Devices
         Script("start " & electronics & " " & serial & " " & n)
     End Sub
 
+    ''' <summary>
+    ''' Starts the simulated device on /dev/ttyUSB90 and connects to it, runs body, then disconnects and
+    ''' stops the device.
+    ''' </summary>
+    Public Sub WithDevice(ByVal electronics As String, ByVal serial As String, ByVal body As Action)
+        Start(electronics, serial, 90)
+        Try
+            Connect()
+            Ui.WaitFor(Function() Ui.MainForm.tbar_dark.Enabled)
+            body()
+        Finally
+            Disconnect()
+            StopAll()
+        End Try
+    End Sub
+
     Public Sub StopAll()
         Script("stop")
     End Sub

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports SPECview_7_1.GUI
 
 ''' <summary>
@@ -8,7 +7,6 @@ Imports SPECview_7_1.GUI
 Public Class GraphTests
     Implements IClassFixture(Of GraphTests.Device)
 
-    Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
     Private Shared ReadOnly Folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "graph" & Process.GetCurrentProcess().Id)).FullName
 
     ''' <summary>One connected device for the class.</summary>
@@ -25,42 +23,15 @@ Public Class GraphTests
         End Sub
     End Class
 
-    ''' <summary>
-    ''' Acts once, in the next dialog of that type.
-    ''' </summary>
-    Private Shared Sub Answer(ByVal name As String, ByVal act As Action(Of Form))
-        Ui.Run(Sub() Ui.Dialogs(name) = Sub(f)
-                                            Ui.Dialogs.Remove(name)
-                                            act(f)
-                                        End Sub)
-    End Sub
-
-    ''' <summary>
-    ''' Common dialogs are CommonDialog+DialogForm under Mono. A file dialog: type the name, pick the
-    ''' filter, Save/Open; the print dialog: Print (to its default printer).
-    ''' </summary>
-    Private Shared Sub AnswerFile(ByVal path As String, Optional ByVal filter As Integer = 1)
-        Answer("DialogForm", Sub(f)
-                                 Dim d = f.GetType().GetField("owner", Flags).GetValue(f)
-                                 If TypeOf d Is PrintDialog Then
-                                     CType(GetType(PrintDialog).GetField("accept_button", Flags).GetValue(d), Button).PerformClick()
-                                     Return
-                                 End If
-                                 CType(GetType(FileDialog).GetField("fileTypeComboBox", Flags).GetValue(d), ComboBox).SelectedIndex = filter - 1
-                                 CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(d), ComboBox).Text = path
-                                 CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(d), Button).PerformClick()
-                             End Sub)
-    End Sub
-
     ''' <summary>Checks the named series in the series list and presses OK.</summary>
     Private Shared Sub AnswerSeries(ParamArray names As String())
-        Answer("list_graph_series", Sub(f)
-                                        Dim d = CType(f, list_graph_series)
-                                        For i = 0 To d.cb_graph_list.Items.Count - 1
-                                            d.cb_graph_list.SetItemChecked(i, names.Contains(d.cb_graph_list.Items(i).ToString()))
-                                        Next
-                                        d.OK_Button.PerformClick()
-                                    End Sub)
+        Ui.Once("list_graph_series", Sub(f)
+                                           Dim d = CType(f, list_graph_series)
+                                           For i = 0 To d.cb_graph_list.Items.Count - 1
+                                               d.cb_graph_list.SetItemChecked(i, names.Contains(d.cb_graph_list.Items(i).ToString()))
+                                           Next
+                                           d.OK_Button.PerformClick()
+                                       End Sub)
     End Sub
 
     ''' <summary>Clear All (answered Yes), as each test starts: empty chart, counters and parameters reset.</summary>
@@ -85,7 +56,7 @@ Public Class GraphTests
 
     ''' <summary>File -> Read File of the file: its one curve is plotted as name_Read with the same points.</summary>
     Private Shared Sub ReadBack(ByVal file As String, ByVal name As String)
-        AnswerFile(file)
+        Ui.AnswerFile(file)
         SyncLock Ui.Shown : Ui.Shown.Clear() : End SyncLock
         Ui.Run(Sub() Ui.MainForm.ReadFileToolStripMenuItem.PerformClick())
         Assert.Empty(Ui.Shown)
@@ -98,7 +69,7 @@ Public Class GraphTests
         ClearAll()
         Dim name = Dark()
         Dim file = IO.Path.Combine(Folder, "dark.txt")
-        AnswerFile(file)
+        Ui.AnswerFile(file)
         AnswerSeries(name)
         Ui.Run(Sub() Ui.MainForm.mbar_save_text.PerformClick())
         Ui.WaitFor(Function() export_measurement_data.bool_save_completed AndAlso Ui.Shown.Count > 0)
@@ -111,7 +82,7 @@ Public Class GraphTests
         ClearAll()
         Dim name = Dark()
         Dim file = IO.Path.Combine(Folder, "dark.xlsx")
-        AnswerFile(file, 2)
+        Ui.AnswerFile(file, 2)
         AnswerSeries(name)
         Ui.Run(Sub() Ui.MainForm.cb_export_graph.SelectedItem = "Excel file")
         Ui.WaitFor(Function() export_measurement_data.bool_save_completed AndAlso Ui.Shown.Count > 0)
@@ -136,7 +107,7 @@ Public Class GraphTests
         ClearAll()
         Dark()
         Dim file = IO.Path.Combine(Folder, "chart.png")
-        AnswerFile(file, 2)
+        Ui.AnswerFile(file, 2)
         Ui.Run(Sub() Ui.MainForm.mbar_save_image.PerformClick())
         Using image = Drawing.Image.FromFile(file)
             Assert.Equal(Drawing.Imaging.ImageFormat.Png, image.RawFormat)
@@ -188,13 +159,13 @@ Public Class GraphTests
     Public Sub AxesPropertiesSetTheYRange()
         ClearAll()
         Dark()
-        Answer("graph_formatting", Sub(f)
-                                       Dim d = CType(f, graph_formatting)
-                                       d.chb_yaxis_range.Checked = False
-                                       d.tb_yaxis_min.Text = "0"
-                                       d.tb_yaxis_max.Text = "5000"
-                                       d.OK_Button.PerformClick()
-                                   End Sub)
+        Ui.Once("graph_formatting", Sub(f)
+                                          Dim d = CType(f, graph_formatting)
+                                          d.chb_yaxis_range.Checked = False
+                                          d.tb_yaxis_min.Text = "0"
+                                          d.tb_yaxis_max.Text = "5000"
+                                          d.OK_Button.PerformClick()
+                                      End Sub)
         Ui.Run(Sub() Ui.MainForm.tbar_axes_properties.PerformClick())
         Assert.Equal(5000.0, Ui.Run(Function() Ui.MainForm.Chart1.ChartAreas(0).AxisY.Maximum))
         Assert.Equal(0.0, Ui.Run(Function() Ui.MainForm.Chart1.ChartAreas(0).AxisY.Minimum))
@@ -204,22 +175,18 @@ Public Class GraphTests
     Public Sub DataSeriesPropertiesSetTheLineWidth()
         ClearAll()
         Dim name = Dark()
-        Answer("graph_data_series_formattting", Sub(f)
-                                                    Dim d = CType(f, graph_data_series_formattting)
-                                                    d.nud_line_width.Value = 3
-                                                    d.OK_Button.PerformClick()
-                                                End Sub)
+        Ui.Once("graph_data_series_formattting", Sub(f)
+                                                       Dim d = CType(f, graph_data_series_formattting)
+                                                       d.nud_line_width.Value = 3
+                                                       d.OK_Button.PerformClick()
+                                                   End Sub)
         Ui.Run(Sub() Ui.MainForm.DataSeriesPropertiesToolStripMenuItem.PerformClick())
         Assert.Equal(3, Ui.Run(Function() Ui.MainForm.Chart1.Series(name).BorderWidth))
     End Sub
 
-    ''' <summary>Mono's InputBox is a plain Form with a TextBox and OK as its accept button.</summary>
     <Fact>
     Public Sub EditGraphTitleSetsTheChartTitle()
-        Answer("Form", Sub(f)
-                           f.Controls.OfType(Of TextBox)().First().Text = "Lamp test"
-                           CType(f.AcceptButton, Button).PerformClick()
-                       End Sub)
+        Ui.TypeIn("Lamp test")
         Ui.Run(Sub() Ui.MainForm.EditGraphTitleToolStripMenuItem.PerformClick())
         Assert.Equal("Lamp test", Ui.Run(Function() Ui.MainForm.Chart1.Titles(0).Text))
     End Sub
@@ -257,7 +224,7 @@ Public Class GraphTests
         Dim home = IO.File.ReadLines("/etc/passwd").Select(Function(l) l.Split(":"c)).First(Function(p) p(0) = Environment.UserName)(5)
         Dim pdfs = IO.Path.Combine(home, "PDF")
         Dim before = If(IO.Directory.Exists(pdfs), IO.Directory.GetFiles(pdfs), New String() {})
-        AnswerFile("")
+        Ui.AnswerFile("")
         Ui.Run(Sub() Ui.MainForm.PrintToolStripButton.PerformClick())
         Dim made As String() = {}
         Dim sw = Stopwatch.StartNew()

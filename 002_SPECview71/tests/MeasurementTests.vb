@@ -20,21 +20,9 @@ Public Class MeasurementTests
                End Sub)
     End Sub
 
-    Private Shared Sub Connected(ByVal electronics As String, ByVal serial As String, ByVal body As Action)
-        Devices.Start(electronics, serial, 90)
-        Try
-            Devices.Connect()
-            Ui.WaitFor(Function() Ui.MainForm.tbar_dark.Enabled)
-            body()
-        Finally
-            Devices.Disconnect()
-            Devices.StopAll()
-        End Try
-    End Sub
-
     <Fact>
     Public Sub DarkReferenceSampleAreMeasuredPlottedAndExported()
-        Connected("sdcm3", "67123456", Sub()
+        WithDevice("sdcm3", "67123456", Sub()
                                              Dim dev = instance_common_spectrometer
                                              HotKey(Keys.F5)
                                              Click(Ui.MainForm.mbar_reference)
@@ -66,7 +54,7 @@ Public Class MeasurementTests
 
     <Fact>
     Public Sub PanelParametersReachTheDevice()
-        Connected("sdcm3", "67123456", Sub()
+        WithDevice("sdcm3", "67123456", Sub()
                                              Ui.Run(Sub()
                                                         Ui.MainForm.tb_integration_time.Text = "200"
                                                         Ui.MainForm.tb_average_scan.Text = "4"
@@ -87,43 +75,28 @@ Public Class MeasurementTests
                                          End Sub)
     End Sub
 
-    ''' <summary>The next input box gets this text and OK (under Mono an InputBox is a plain Form).</summary>
-    Private Shared Sub Typed(ByVal text As String)
-        Ui.Run(Sub() Ui.Dialogs("Form") = Sub(f)
-                                              f.Controls.OfType(Of TextBox)().First().Text = text
-                                              CType(f.AcceptButton, Button).PerformClick()
-                                          End Sub)
-    End Sub
-
     <Fact>
     Public Sub DataTransferAndContinuousModeSettingsReachTheDeviceAndTheTimers()
-        Try
-            Connected("sdcm3", "67123456", Sub()
-                                                 Dim dev = instance_common_spectrometer
-                                                 Typed("250")
-                                                 Click(Ui.MainForm.mbar_scan_delay)
-                                                 Assert.Equal(250, dev.general_properties._scan_delay)
-                                                 Assert.Contains("250", Ui.Run(Function() dev.firmware_interface.get_scan_delay(dev)))
-                                                 Typed("7")
-                                                 Click(Ui.MainForm.tbar_pooling_delay)
-                                                 Typed("x")
-                                                 Click(Ui.MainForm.tbar_pooling_delay)
-                                                 Assert.Equal(7, dev.hardware_interface.COM_Pooling_delay)
-                                                 Assert.Contains(Ui.Shown, Function(m) m.Contains("Value is not a valid integer"))
-                                                 Ui.Run(Sub() Ui.Dialogs("timing_control") = Sub(f)
-                                                                                                 CType(f, timing_control).tb_lamp_pre_heat.Text = "100"
-                                                                                                 CType(f, timing_control).tb_time_interval.Text = "20"
-                                                                                                 CType(f, timing_control).OK_Button.PerformClick()
-                                                                                             End Sub)
-                                                 Click(Ui.MainForm.tbar_continuous_settings)
-                                                 Assert.Equal({100L, 20L}, {LED_heating_time, delta_T_time})
-                                             End Sub)
-        Finally
-            Ui.Run(Sub()
-                       Ui.Dialogs.Remove("Form")
-                       Ui.Dialogs.Remove("timing_control")
-                   End Sub)
-        End Try
+        WithDevice("sdcm3", "67123456", Sub()
+                                             Dim dev = instance_common_spectrometer
+                                             Ui.TypeIn("250")
+                                             Click(Ui.MainForm.mbar_scan_delay)
+                                             Assert.Equal(250, dev.general_properties._scan_delay)
+                                             Assert.Contains("250", Ui.Run(Function() dev.firmware_interface.get_scan_delay(dev)))
+                                             Ui.TypeIn("7")
+                                             Click(Ui.MainForm.tbar_pooling_delay)
+                                             Ui.TypeIn("x")
+                                             Click(Ui.MainForm.tbar_pooling_delay)
+                                             Assert.Equal(7, dev.hardware_interface.COM_Pooling_delay)
+                                             Assert.Contains(Ui.Shown, Function(m) m.Contains("Value is not a valid integer"))
+                                             Ui.Once("timing_control", Sub(f)
+                                                                           CType(f, timing_control).tb_lamp_pre_heat.Text = "100"
+                                                                           CType(f, timing_control).tb_time_interval.Text = "20"
+                                                                           CType(f, timing_control).OK_Button.PerformClick()
+                                                                       End Sub)
+                                             Click(Ui.MainForm.tbar_continuous_settings)
+                                             Assert.Equal({100L, 20L}, {LED_heating_time, delta_T_time})
+                                         End Sub)
     End Sub
 
     <Fact>
@@ -131,7 +104,7 @@ Public Class MeasurementTests
         Dim docs = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "SPECview")
         IO.Directory.CreateDirectory(docs)
         IO.File.WriteAllLines(IO.Path.Combine(docs, "67123456_irradiance.txt"), {"500" & vbTab & "2", "605" & vbTab & "2", "710" & vbTab & "4"})
-        Connected("sdcm3", "67123456", Sub()
+        WithDevice("sdcm3", "67123456", Sub()
                                              Dim dev = instance_common_spectrometer
                                              Click(Ui.MainForm.tbar_dark)
                                              HotKey(Keys.F8)
@@ -145,7 +118,7 @@ Public Class MeasurementTests
 
     <Fact>
     Public Sub NoiseAndSnrAreShownAfterTheirRuns()
-        Connected("sdcm3", "67123456", Sub()
+        WithDevice("sdcm3", "67123456", Sub()
                                              Ui.Run(Sub() Ui.Dialogs("Noise_measurement") = Sub(f)
                                                                                                  CType(f, Noise_measurement).tb_noise.Text = "4"
                                                                                                  CType(f, Noise_measurement).OK_Button.PerformClick()
@@ -162,7 +135,7 @@ Public Class MeasurementTests
     <Fact>
     Public Sub ContinuousModeRepeatsAndBacksUpUntilUnchecked()
         Dim docs = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "SPECview")
-        Connected("sdcm3", "67123456", Sub()
+        WithDevice("sdcm3", "67123456", Sub()
                                              Click(Ui.MainForm.tbar_dark)
                                              Ui.Run(Sub()
                                                         Ui.MainForm.tb_refresh_count.Text = "3"
@@ -207,9 +180,8 @@ Public Class MeasurementTests
             Click(Ui.MainForm.tbar_dark)
             Assert.True(Points("Dark 2").Length > Points("VIS Dark 1").Length)
             ' the joined curve takes UV/VIS up to the cut-off wavelength (950 nm at start), NIR from there
-            Typed("1000")
+            Ui.TypeIn("1000")
             Click(Ui.MainForm.tbar_cutoff_wavelength)
-            Ui.Run(Sub() Ui.Dialogs.Remove("Form"))
             Click(Ui.MainForm.tbar_dark)
             Dim x = Ui.Run(Function() Ui.MainForm.Chart1.Series(Columns().Last()).Points.Select(Function(p) p.XValue).ToArray())
             Assert.InRange(x.Where(Function(v) v < 1050).Max(), 951.0, 1000.0)   ' (NIR from 1080 nm)
@@ -221,7 +193,7 @@ Public Class MeasurementTests
 
     <Fact>
     Public Sub BaskitMeasuresTheBlueLedWithItsOwnIntegrationTime()
-        Connected("baskit", "67123456", Sub()
+        WithDevice("baskit", "67123456", Sub()
                                               Dim dev = instance_common_spectrometer
                                               Assert.True(isBASkit)
                                               Ui.Run(Sub() Ui.MainForm.tb_integratTime_blue.Text = "100")
@@ -239,7 +211,7 @@ Public Class MeasurementTests
 
     <Fact>
     Public Sub CurveFitsProcessReferenceAndSample()
-        Connected("sdcm3", "67123456", Sub()
+        WithDevice("sdcm3", "67123456", Sub()
                                              Click(Ui.MainForm.tbar_dark)
                                              ' (the curve-fit flags are shared; each item is unchecked again after its run)
                                              For Each item In {"MOA", "Lagrange", "SG", "Spline fit"}

@@ -10,20 +10,6 @@ Public Class PropertiesTests
     Private Shared failure As Exception
     Private Shared ReadOnly Folder As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Personal), "SPECview")
 
-    Private Shared Sub WithDevice(ByVal electronics As String, ByVal number As String, ByVal body As Action)
-        Devices.Start(electronics, number, 90)
-        Try
-            Devices.Connect()
-            Try
-                body()
-            Finally
-                Devices.Disconnect()
-            End Try
-        Finally
-            Devices.StopAll()
-        End Try
-    End Sub
-
     ''' <summary>Acts in a dialog when it opens; a failure is kept and the dialog closed, so no run hangs.</summary>
     Private Shared Sub InDialog(ByVal name As String, ByVal act As Action(Of Form))
         Ui.Dialogs(name) = Sub(f)

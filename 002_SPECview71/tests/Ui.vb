@@ -83,6 +83,40 @@ Public NotInheritable Class Ui
         Loop
     End Sub
 
+    ''' <summary>Acts once in the next dialog of that form type.</summary>
+    Public Shared Sub Once(ByVal name As String, ByVal act As Action(Of Form))
+        Run(Sub() Dialogs(name) = Sub(f)
+                                      Dialogs.Remove(name)
+                                      act(f)
+                                  End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Common dialogs are CommonDialog+DialogForm under Mono. The next file dialog: type the name, pick the
+    ''' filter, Save/Open; the next print dialog: Print (to its default printer).
+    ''' </summary>
+    Public Shared Sub AnswerFile(ByVal path As String, Optional ByVal filter As Integer = 1)
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Once("DialogForm", Sub(f)
+                               Dim d = f.GetType().GetField("owner", flags).GetValue(f)
+                               If TypeOf d Is PrintDialog Then
+                                   CType(GetType(PrintDialog).GetField("accept_button", flags).GetValue(d), Button).PerformClick()
+                                   Return
+                               End If
+                               CType(GetType(FileDialog).GetField("fileTypeComboBox", flags).GetValue(d), ComboBox).SelectedIndex = filter - 1
+                               CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(d), ComboBox).Text = path
+                               CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(d), Button).PerformClick()
+                           End Sub)
+    End Sub
+
+    ''' <summary>The next input box (under Mono a plain Form with a TextBox and OK as its accept button) gets this text, OK.</summary>
+    Public Shared Sub TypeIn(ByVal text As String)
+        Once("Form", Sub(f)
+                         f.Controls.OfType(Of TextBox)().First().Text = text
+                         CType(f.AcceptButton, Button).PerformClick()
+                     End Sub)
+    End Sub
+
     ''' <summary>
     ''' A dialog that closes and opens again between two timer ticks is answered again.
     ''' </summary>
