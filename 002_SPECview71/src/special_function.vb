@@ -1124,7 +1124,7 @@ Module special_function
         For i As Integer = 0 To spectrumX.Count - windowSize - 1
             coefficients = Fit.Polynomial(spectrumX.GetRange(i, windowSize).ToArray, spectrumY.GetRange(i, windowSize).ToArray, polynomialOrder)
             'set this value in the original Y data
-            output_Y(i) = Polynomial.Evaluate(spectrumX(i + windowSize / 2), coefficients)
+            output_Y(i) = Polynomial.Evaluate(spectrumX(i + windowSize \ 2), coefficients)
         Next
         Return output_Y
     End Function

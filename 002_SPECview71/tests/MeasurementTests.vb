@@ -222,6 +222,15 @@ Public Class MeasurementTests
                                                         End Sub)
                                                  Try
                                                      Click(Ui.MainForm.tbar_reference)
+                                                     If item = "SG" Then
+                                                         ' each smoothed point lies on the measured reference at its own wavelength (within
+                                                         ' the noise, about 7 counts; one pixel off is up to 130)
+                                                         Dim dev = instance_common_spectrometer
+                                                         Dim x = dev.x_axis_wavelength_buffer.ToList()
+                                                         Dim pts = Ui.Run(Function() Ui.MainForm.Chart1.Series(Columns().Last()).Points.ToArray())
+                                                         Dim off = pts.Select(Function(p) Math.Abs(p.YValues(0) - dev.reference_output_from_spectrometer_restructured(x.IndexOf(p.XValue)))).ToArray()
+                                                         Assert.InRange(off.Average(), 0.0, 12.0)
+                                                     End If
                                                      Click(Ui.MainForm.tbar_sample)
                                                      Click(Ui.MainForm.tbar_transmission)   ' the sample again, in transmission
                                                  Finally
