@@ -81,6 +81,9 @@ Module Load_gui_defaults
         'adjust the chart size
         GUI.Chart1.Size = New Size(GUI.Width - 250, GUI.Height - 150)
         'adjust the zedgraph size
+        ' ZedGraphControl makes its window in its constructor, before the form has one; added again
+        ' now, its window becomes a child of the form's (under Mono it otherwise stays unparented).
+        GUI.Controls.Remove(GUI.zg1) : GUI.Controls.Add(GUI.zg1)
         GUI.zg1.Visible = False
         GUI.zg1.Size = New Size(GUI.Width - 298, GUI.Height - 150)
 

@@ -13,7 +13,7 @@ Public Class password_properties
 
     ''' <summary>
     ''' The same super-user check as password_box. Only the right password opens the properties
-    ''' for editing; a wrong one keeps this prompt open for another try.
+    ''' for editing; after a wrong one the prompt closes too, since OK has set DialogResult.
     ''' </summary>
     Private Sub check_password()
 

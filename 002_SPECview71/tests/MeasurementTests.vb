@@ -143,12 +143,16 @@ Public Class MeasurementTests
                                                     End Sub)
                                              HotKey(Keys.F9 Or Keys.Control)
                                              Assert.True(bool_continuous_mode)
+                                             ' the live graph is shown in the main window, over the MS chart, until unchecked
+                                             Ui.Run(Sub() Assert.Equal(Ui.MainForm.PointToScreen(Ui.MainForm.zg1.Location), Ui.MainForm.zg1.PointToScreen(Drawing.Point.Empty)))
+                                             Assert.True(Ui.Run(Function() Ui.MainForm.zg1.Visible))
                                              Click(Ui.MainForm.tbar_dark)
                                              Ui.WaitFor(Function() IO.Directory.GetFiles(docs, "*_backup.xml").Length > 0)
                                              Assert.Contains("Dark", IO.File.ReadAllText(IO.Directory.GetFiles(docs, "*_backup.xml")(0)))
                                              HotKey(Keys.F9)
                                              Ui.WaitFor(Function() Not Ui.MainForm.bgwrk_dark.IsBusy)
                                              Assert.False(bool_continuous_mode)
+                                             Assert.False(Ui.Run(Function() Ui.MainForm.zg1.Visible))
                                          End Sub)
     End Sub
 
