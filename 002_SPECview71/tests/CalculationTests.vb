@@ -344,18 +344,12 @@ Public Class CalculationTests
     <Fact>
     Public Sub Sc30tAMatricesAreFoundForTheNirAndSdcm2Devices()
         Device.Release()
-        Devices.Start("sdcm2", "67596063", 90)
-        Devices.Start("bim", "24596064", 91)
-        Try
-            Devices.Connect()
+        Devices.WithExtendedDevices(Sub()
             Assert.DoesNotContain(Ui.Shown, Function(s) s.Contains("SC30T") OrElse s.Contains("A-Matrix") OrElse s.Contains("A matrix"))
             Assert.True(Ui.Run(Function() Ui.MainForm.VIS_SC30T.dataset_isAvailable()))
             Assert.True(Ui.Run(Function() Ui.MainForm.NIR_SC30T.dataset_isAvailable()))
             ' the NIR matrix (1000..1600 nm) cut to the device's range, from 1080 nm
             Assert.Equal({1080.0F, 1600.0F}, Ui.Run(Function() {Ui.MainForm.NIR_SC30T.getXWaveA().First(), Ui.MainForm.NIR_SC30T.getXWaveA().Last()}))
-        Finally
-            Device.Connected = True
-            Device.Release()
-        End Try
+        End Sub)
     End Sub
 End Class

@@ -23,19 +23,13 @@ Public Class ConnectTests
 
     <Fact>
     Public Sub ConnectWithUvVisAndNirDevicesUsesExtendedMode()
-        Devices.Start("sdcm2", "67596063", 90)
-        Devices.Start("bim", "24596064", 91)
-        Try
-            Devices.Connect()
+        Devices.WithExtendedDevices(Sub()
             Assert.Contains(Ui.Shown, Function(s) s.Contains("Ready for measurement"))
             Assert.True(bool_extended_mode)
             Assert.Contains("SDCM2", instance_uv_vis_spectrometer.general_properties._electronic_type_and_version)
             Assert.Contains("BIM", instance_nir_spectrometer.general_properties._electronic_type_and_version)
             Assert.Equal(256, instance_nir_spectrometer.general_properties._pixel_per_line)
-            Devices.Disconnect()
-        Finally
-            Devices.StopAll()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>

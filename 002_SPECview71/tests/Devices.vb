@@ -32,6 +32,12 @@ Public Module Devices
         End Try
     End Sub
 
+    ''' <summary>WithDevice in extended mode: a UV/VIS SDCM2 on /dev/ttyUSB90 beside a NIR BIM on /dev/ttyUSB91.</summary>
+    Public Sub WithExtendedDevices(ByVal body As Action)
+        Start("bim", "24596064", 91)
+        WithDevice("sdcm2", "67596063", body)
+    End Sub
+
     Public Sub StopAll()
         Script("stop")
     End Sub

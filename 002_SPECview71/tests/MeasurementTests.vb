@@ -158,11 +158,7 @@ Public Class MeasurementTests
 
     <Fact>
     Public Sub ExtendedModeMeasuresBothDevicesInTheDividedView()
-        Devices.Start("sdcm2", "67596063", 90)
-        Devices.Start("bim", "24596064", 91)
-        Try
-            Devices.Connect()
-            Ui.WaitFor(Function() Ui.MainForm.tbar_dark.Enabled)
+        WithExtendedDevices(Sub()
             Assert.True(bool_extended_mode)
             Click(Ui.MainForm.SplitGraphToolStripButton)
             Assert.True(dividedView)
@@ -189,10 +185,7 @@ Public Class MeasurementTests
             Click(Ui.MainForm.tbar_dark)
             Dim x = Ui.Run(Function() Ui.MainForm.Chart1.Series(Columns().Last()).Points.Select(Function(p) p.XValue).ToArray())
             Assert.InRange(x.Where(Function(v) v < 1050).Max(), 951.0, 1000.0)   ' (NIR from 1080 nm)
-            Devices.Disconnect()
-        Finally
-            Devices.StopAll()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
