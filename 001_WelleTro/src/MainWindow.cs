@@ -329,6 +329,7 @@ namespace WelleTro
                     int portID = myspec.GetPortID(myspec.PortName[0]);                    
                     try
                     {
+                        btnMeasure.IsEnabled = false;
                         // The blocking native measurement runs off the UI thread; Ydata is written
                         // there and read on the UI thread only after the await.
                         await Task.Run(() =>
@@ -341,6 +342,10 @@ namespace WelleTro
                     catch (Exception ex)
                     {
                         MessageBox.Show("Measurement Exception: " + ex.ToString(), "Measurement", MessageBoxButton.OK, MessageBoxImage.Error);
+                    }
+                    finally
+                    {
+                        btnMeasure.IsEnabled = true;
                     }
                 }
             }
