@@ -102,7 +102,7 @@ namespace WelleTro
         }
 
         /// <summary>
-        /// Matching is by substring on trimmed names, and only the last match is removed.
+        /// Matching is by whole trimmed name, and only the last match is removed.
         /// </summary>
         public void RemoveUsedPorts(string portToRemove)
         {
@@ -111,7 +111,7 @@ namespace WelleTro
             for (int i = 0; i < UsedPorts.Count; i++)
             {
                 UsedPorts[i] = UsedPorts[i].Trim();
-                if (UsedPorts[i].Contains(portToRemove))
+                if (UsedPorts[i] == portToRemove)
                 {
                     position = i;
                 }
