@@ -180,7 +180,7 @@ Partial Public Class GUI
 
         Dim peak_index() As Integer = {}
         Try
-            peak_index = id(y, y_avg, y_sd, peak_sigma)
+            peak_index = find_peak_indices(y, y_avg, y_sd, peak_sigma)
         Catch ex As Exception
             MsgBox(ex.ToString, MsgBoxStyle.Critical, module_name)
         End Try
@@ -191,7 +191,7 @@ Partial Public Class GUI
         For index As Integer = 0 To peak_index.Length - 1
             peak_index_annotation = New CalloutAnnotation
             ' Peaks are placed on the last series in Chart1, so the indices must be valid for that
-            ' series. If id throws, peak_index stays empty and the annotations are just cleared.
+            ' series. If find_peak_indices throws, peak_index stays empty and the annotations are just cleared.
             peak_index_annotation.AnchorDataPoint = Chart1.Series(Chart1.Series.Count - 1).Points(peak_index(index))
             peak_index_annotation.Text = "X = " & Chart1.Series(Chart1.Series.Count - 1).Points(peak_index(index)).XValue.ToString("0.00")
             Chart1.Annotations.Add(peak_index_annotation)
@@ -256,7 +256,7 @@ Partial Public Class GUI
         calculate_standard_deviation = Math.Sqrt(sd / (elements - 1)) / temp
     End Function
 
-    Friend Function id(ByVal input_y_data() As Double, ByVal input_y_smooth() As Double, ByVal input_y_SD() As Double, ByVal sigma As Single) As Integer()
+    Friend Function find_peak_indices(ByVal input_y_data() As Double, ByVal input_y_smooth() As Double, ByVal input_y_SD() As Double, ByVal sigma As Single) As Integer()
         Dim index_array() As Integer = {}
         Dim peak_index_array() As Integer = {}
 
@@ -351,7 +351,7 @@ Partial Public Class GUI
             peak_index_array(index) = max_value_find(y_new_value, index_new_value)
         Next
 
-        id = peak_index_array
+        find_peak_indices = peak_index_array
     End Function
 
     Private Function max_value_find(ByRef arr() As Long, ByRef arr_index() As Integer) As Integer
