@@ -149,6 +149,7 @@ Public Class COM_port : Implements hardware_interface, IDisposable
                 If spectrometer_controlled_at_serial_port.PortName = _available_port_name(counter) Then bool_comport_exists = True : Exit For
             Next
 
+            _open_success = False
             Try
                 If bool_comport_exists = True Then
                     If spectrometer_controlled_at_serial_port Is Nothing Then
