@@ -71,7 +71,7 @@ Partial Public Class GUI
         If bool_simple_mode Then
             SimplePlot(series_name, instance_common_spectrometer.x_axis_pixel_buffer_filtered, instance_common_spectrometer.absorbance_output_with_spline, instance_common_spectrometer.x_axis_wavelength_buffer_filtered, instance_common_spectrometer.absorbance_output_with_spline, True)
         ElseIf bool_extended_mode Then
-            ExtendedViewPlotVISNIR(series_name, instance_uv_vis_spectrometer.x_axis_pixel_buffer, instance_uv_vis_spectrometer.absorbance_output_with_spline, instance_nir_spectrometer.x_axis_pixel_buffer, instance_nir_spectrometer.absorbance_output_with_spline, instance_uv_vis_spectrometer.x_axis_wavelength_buffer_filtered, instance_uv_vis_spectrometer.absorbance_output_with_spline, instance_nir_spectrometer.x_axis_wavelength_buffer_filtered, instance_nir_spectrometer.absorbance_output_with_spline, True)
+            ExtendedViewPlotVISNIR(series_name, instance_uv_vis_spectrometer.x_axis_pixel_buffer_filtered, instance_uv_vis_spectrometer.absorbance_output_with_spline, instance_nir_spectrometer.x_axis_pixel_buffer_filtered, instance_nir_spectrometer.absorbance_output_with_spline, instance_uv_vis_spectrometer.x_axis_wavelength_buffer_filtered, instance_uv_vis_spectrometer.absorbance_output_with_spline, instance_nir_spectrometer.x_axis_wavelength_buffer_filtered, instance_nir_spectrometer.absorbance_output_with_spline, True)
         End If
 
     End Sub
@@ -184,11 +184,15 @@ Partial Public Class GUI
 
             Try
                 ' Parallel.Invoke gathers any exception from either device into one
-                ' AggregateException. It is caught here, and the routine then goes on to plot and
-                ' log whatever the buffers hold.
+                ' AggregateException. It is caught here, the error is shown, and the routine ends
+                ' without plotting or logging.
                 Parallel.Invoke(Sub() irradiance_measurement_data_processing(instance_uv_vis_spectrometer, VIS_SC30T), Sub() irradiance_measurement_data_processing(instance_nir_spectrometer, NIR_SC30T))
             Catch ex As Exception
-                MsgBox("")
+                MsgBox(ex.GetBaseException().Message)
+                If bool_timed_temperature_possible Then
+                    resume_temperature_thread()
+                End If
+                Exit Sub
             End Try
 
             ' The byte count shown is the sum over both devices.
@@ -300,9 +304,9 @@ Partial Public Class GUI
 
         End If
 
-        ' Calibration is applied only when the spline result and the calibration buffer have the
-        ' same length. Otherwise the spline values stay uncalibrated.
-        If spectrometer_instance.irradiance_output_with_spline.Length = spectrometer_instance.irradiance_calibration_buffer.Length Then
+        ' Calibration is applied only in wavelength mode and when the spline result and the
+        ' calibration buffer have the same length. Otherwise the spline values stay uncalibrated.
+        If bool_x_axis_in_wavelength = True AndAlso spectrometer_instance.irradiance_output_with_spline.Length = spectrometer_instance.irradiance_calibration_buffer.Length Then
 
             For i = 0 To spectrometer_instance.irradiance_output_with_spline.Length - 1
                 'Division by integration time
@@ -471,7 +475,7 @@ Partial Public Class GUI
 
         Else
 
-            ToolTip1.SetToolTip(lb_order1, "SNR = Final value (Min/Max)")
+            ToolTip1.SetToolTip(lb_order2, "SNR = Final value (Min/Max)")
             lb_order2.Text = "SNR [ rms ] = " & String.Format("{0:F2}", Noise.snr_rms) & Space(2) & "(" & String.Format("{0:F1}", Noise.snr_rms_min) & " / " & String.Format("{0:F1}", Noise.snr_rms_max) & ")"
 
             lb_order1.Text = ""
