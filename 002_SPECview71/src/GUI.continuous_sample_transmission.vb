@@ -27,80 +27,83 @@ Partial Public Class GUI
         ' The loop starts only if timing_maintainence sets bool_LED_heating_time back to True,
         ' because it is cleared just above. It stops when either flag goes False.
         ' CancellationPending is never read inside the loop.
-        Do While bool_continuous_mode And bool_LED_heating_time
+        Try
+            Do While bool_continuous_mode And bool_LED_heating_time
 
-            delta_T = Now
+                delta_T = Now
 
-            ' When neither mode flag is set nothing is measured. The loop still sleeps, plots the
-            ' buffers it already holds and updates the status.
-            If bool_simple_mode Then
-                instance_common_spectrometer.firmware_interface.light_measurement(instance_common_spectrometer) 'returns y axis in analog counts
-                ' Simple mode processes the common spectrometer with ComSC30T. Extended mode pairs
-                ' UV-VIS with VIS_SC30T and NIR with NIR_SC30T.
-                sample_measurement_data_processing(instance_common_spectrometer, ComSC30T)
-            ElseIf bool_extended_mode Then
+                ' When neither mode flag is set nothing is measured. The loop still sleeps, plots the
+                ' buffers it already holds and updates the status.
+                If bool_simple_mode Then
+                    instance_common_spectrometer.firmware_interface.light_measurement(instance_common_spectrometer) 'returns y axis in analog counts
+                    ' Simple mode processes the common spectrometer with ComSC30T. Extended mode pairs
+                    ' UV-VIS with VIS_SC30T and NIR with NIR_SC30T.
+                    sample_measurement_data_processing(instance_common_spectrometer, ComSC30T)
+                ElseIf bool_extended_mode Then
 
-                ' Both spectrometers measure at the same time, and Parallel.Invoke waits for both
-                ' before processing starts, so processing never sees half a reading. An exception
-                ' in either branch comes out of Parallel.Invoke and ends DoWork before the resume
-                ' and reset steps after the loop.
-                Parallel.Invoke(Sub()
-                                    instance_uv_vis_spectrometer.firmware_interface.light_measurement(instance_uv_vis_spectrometer) 'returns y axis in analog counts
-                                End Sub, Sub()
-                                             instance_nir_spectrometer.firmware_interface.light_measurement(instance_nir_spectrometer) 'returns y axis in analog counts
-                                         End Sub)
-                ' Processing runs only after both measurements are done. Each branch works on its
-                ' own spectrometer instance with its own SC30T wrapper.
-                Parallel.Invoke(Sub()
-                                    sample_measurement_data_processing(instance_uv_vis_spectrometer, VIS_SC30T)
-                                End Sub, Sub()
-                                             sample_measurement_data_processing(instance_nir_spectrometer, NIR_SC30T)
-                                         End Sub)
+                    ' Both spectrometers measure at the same time, and Parallel.Invoke waits for both
+                    ' before processing starts, so processing never sees half a reading. An exception
+                    ' in either branch comes out of Parallel.Invoke and ends DoWork after the resume
+                    ' and reset steps in the Finally block.
+                    Parallel.Invoke(Sub()
+                                        instance_uv_vis_spectrometer.firmware_interface.light_measurement(instance_uv_vis_spectrometer) 'returns y axis in analog counts
+                                    End Sub, Sub()
+                                                 instance_nir_spectrometer.firmware_interface.light_measurement(instance_nir_spectrometer) 'returns y axis in analog counts
+                                             End Sub)
+                    ' Processing runs only after both measurements are done. Each branch works on its
+                    ' own spectrometer instance with its own SC30T wrapper.
+                    Parallel.Invoke(Sub()
+                                        sample_measurement_data_processing(instance_uv_vis_spectrometer, VIS_SC30T)
+                                    End Sub, Sub()
+                                                 sample_measurement_data_processing(instance_nir_spectrometer, NIR_SC30T)
+                                             End Sub)
 
+                End If
+
+                Thread.Sleep(continuouswaitTime) 'if there is a delay in the termination of a program immediately when trying to close then ensure that this vairalbe is not too high.
+                ' Falls back to transmission when neither bool_transmission nor bool_absorbance is
+                ' set.
+                If bool_transmission Then
+                    sample_plot_continuous_mode_transmission()
+                ElseIf bool_absorbance Then
+                    sample_plot_continuous_mode_absorbance()
+                Else
+                    sample_plot_continuous_mode_transmission()
+                End If
+
+                ' Invoke is synchronous: the worker waits until the UI thread has run the call. The UI
+                ' thread must not block waiting for this worker while the loop runs.
+                If Me.InvokeRequired Then
+                    Dim d As New deleg_string_input_subroutine1(AddressOf event_handling_subroutine.UpdateStatusLabel)
+                    ' Reaction time counts from the top of the iteration, so it covers measuring,
+                    ' processing, continuouswaitTime and plotting. With a 100 ms wait and 250 ms for
+                    ' the rest it shows about 350 ms.
+                    Me.Invoke(d, New Object() {"Reaction time: " & (Now - delta_T).TotalMilliseconds.ToString & " ms"})
+                End If
+
+                getting_current_temperature_zed_graph()
+                timing_maintainence(delta_T_time, bool_LED_heating_time)
+            Loop
+
+            ' This only reports the cancel to RunWorkerCompleted after the flags have already ended
+            ' the loop.
+            If bgwrk_sample.CancellationPending Then
+                e.Cancel = True
             End If
+        Finally
 
-            Thread.Sleep(continuouswaitTime) 'if there is a delay in the termination of a program immediately when trying to close then ensure that this vairalbe is not too high.
-            ' Falls back to transmission when neither bool_transmission nor bool_absorbance is
-            ' set.
-            If bool_transmission Then
-                sample_plot_continuous_mode_transmission()
-            ElseIf bool_absorbance Then
-                sample_plot_continuous_mode_absorbance()
-            Else
-                sample_plot_continuous_mode_transmission()
+            ' Pause and resume are both gated on bool_timed_temperature_possible, read at different
+            ' times. The flag has to keep one value for the whole run, or the thread is left paused or
+            ' resumed without having been paused.
+            If bool_timed_temperature_possible Then
+                resume_temperature_thread() 'resumes the temperature thread which conflicts with the command temperature thread.
             End If
+            continuous_measurement_triggered_by = Continuous_trigger.Off
 
-            ' Invoke is synchronous: the worker waits until the UI thread has run the call. The UI
-            ' thread must not block waiting for this worker while the loop runs.
-            If Me.InvokeRequired Then
-                Dim d As New deleg_string_input_subroutine1(AddressOf event_handling_subroutine.UpdateStatusLabel)
-                ' Reaction time counts from the top of the iteration, so it covers measuring,
-                ' processing, continuouswaitTime and plotting. With a 100 ms wait and 250 ms for
-                ' the rest it shows about 350 ms.
-                Me.Invoke(d, New Object() {"Reaction time: " & (Now - delta_T).TotalMilliseconds.ToString & " ms"})
-            End If
-
-            getting_current_temperature_zed_graph()
-            timing_maintainence(delta_T_time, bool_LED_heating_time)
-        Loop
-
-        ' This only reports the cancel to RunWorkerCompleted after the flags have already ended
-        ' the loop.
-        If bgwrk_sample.CancellationPending Then
-            e.Cancel = True
-        End If
-
-        ' Pause and resume are both gated on bool_timed_temperature_possible, read at different
-        ' times. The flag has to keep one value for the whole run, or the thread is left paused or
-        ' resumed without having been paused.
-        If bool_timed_temperature_possible Then
-            resume_temperature_thread() 'resumes the temperature thread which conflicts with the command temperature thread.
-        End If
-        continuous_measurement_triggered_by = Continuous_trigger.Off
-
-        bool_transmission = True 'checks all the curve fit options for transmission and plot transmmission data without any curve fit
-        bool_absorbance = False
-        bool_LED_heating_time = False
+            bool_transmission = True 'checks all the curve fit options for transmission and plot transmmission data without any curve fit
+            bool_absorbance = False
+            bool_LED_heating_time = False
+        End Try
 
     End Sub
 
