@@ -303,13 +303,15 @@ Partial Public Class GUI
                     End If
                 End If
 
-                ' This call sits outside the axis test, so it draws plot_data_X and plot_data_Y
-                ' whichever axis is set. Only the wavelength case refreshes them first.
-                If Me.InvokeRequired = True Then
-                    Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
-                    Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
-                Else
-                    Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                ' This call draws plot_data_X and plot_data_Y, so it runs only in the wavelength
+                ' case, after the binding above refreshes them.
+                If bool_x_axis_in_pixel = False AndAlso bool_x_axis_in_wavelength = True Then
+                    If Me.InvokeRequired = True Then
+                        Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
+                        Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
+                    Else
+                        Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                    End If
                 End If
 
             Else 'dividedView = true
@@ -371,11 +373,13 @@ Partial Public Class GUI
                     End If
                 End If
 
-                If Me.InvokeRequired = True Then
-                    Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
-                    Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
-                Else
-                    Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                If bool_x_axis_in_pixel = False AndAlso bool_x_axis_in_wavelength = True Then
+                    If Me.InvokeRequired = True Then
+                        Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
+                        Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
+                    Else
+                        Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                    End If
                 End If
 
             Else 'dividedView = true
