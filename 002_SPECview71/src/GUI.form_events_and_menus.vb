@@ -406,10 +406,10 @@ Partial Public Class GUI
         Dim scan_delay As String
         Dim check_value As Integer 'dummy integer value to check whether input string is convertible to integer
         Dim general_parameters As struct_general_parameters
-        ' Cancel or a non-integer reaches the Else branch. The prompt names the 0 to 30000 ms
-        ' range, but this handler passes any parsed integer on to the firmware.
+        ' Cancel, a non-integer or a value outside the 0 to 30000 ms range named in the prompt
+        ' reaches the Else branch.
         scan_delay = InputBox("Please enter the scan delay in milliseconds. The value should be a valid integer." & vbNewLine & "The valid range is between 0 ms and 30000 ms", "Set Scan delay", dummy_scan_delay.ToString)
-        If Integer.TryParse(scan_delay, check_value) Then
+        If Integer.TryParse(scan_delay, check_value) AndAlso check_value >= 0 AndAlso check_value <= 30000 Then
             If bool_simple_mode = True Then
                 ' The firmware is told the new delay first. The stored general_properties value is
                 ' then read, changed and assigned back as a whole.
@@ -429,10 +429,10 @@ Partial Public Class GUI
                 general_parameters._scan_delay = System.Convert.ToInt32(scan_delay)
                 instance_nir_spectrometer.general_properties = general_parameters
             End If
-            ' This message appears for any value that parsed, in whichever mode branch ran.
+            ' This message appears for any accepted value, in whichever mode branch ran.
             MsgBox("Operation completed successfully", 64 + 0, "Scan delay")
         Else
-            MsgBox("Value is not a valid integer. Please try again", 64 + 0, "Scan delay")
+            MsgBox("Value is not a valid integer between 0 ms and 30000 ms. Please try again", 64 + 0, "Scan delay")
         End If
     End Sub
 #End Region
