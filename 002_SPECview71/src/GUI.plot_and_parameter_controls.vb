@@ -93,12 +93,14 @@ Partial Public Class GUI
         Dim temp_single As Single = 1
         If tb_integration_time.Text.Contains(",") Then
             Dim localstr As String = tb_integration_time.Text
-            localstr.Replace(",", ".")
+            localstr = localstr.Replace(",", ".")
             tb_integration_time.Text = localstr
+            tb_integration_time.SelectionStart = localstr.Length
         End If
-        ' Single.TryParse uses the current culture's decimal separator. Text that does not parse
-        ' leaves the device value unchanged and raises no event.
-        If Single.TryParse(tb_integration_time.Text, temp_single) Then
+        ' With the comma replaced, the text is parsed with '.' as the decimal separator whatever
+        ' the culture. Text that does not parse leaves the device value unchanged and raises no
+        ' event.
+        If Single.TryParse(tb_integration_time.Text, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, temp_single) Then
             instance_common_spectrometer.integration_time = temp_single
             RaiseEvent device_parameter_change()
         End If
