@@ -216,7 +216,7 @@ Partial Public Class GUI
             If (thread_temperature_measurement.IsAlive) Then
                 thread_temperature_measurement.Abort()
             End If
-            bool_timed_temperature_possible = True
+            bool_timed_temperature_possible = False
 
         End If
 
