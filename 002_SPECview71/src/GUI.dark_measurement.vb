@@ -44,9 +44,9 @@ Partial Public Class GUI
             spectrometer_instance.x_axis_pixel_buffer(num_meas_dat_pt) = num_meas_dat_pt
         Next
 
-        ' A calibration is used only when both fit coefficients are nonzero. Otherwise start_pixel
+        ' A calibration is used when either fit coefficient is nonzero. Otherwise start_pixel
         ' and end_pixel stay 0.
-        If spectrometer_instance.general_properties._fit_0 <> 0 And _
+        If spectrometer_instance.general_properties._fit_0 <> 0 Or _
            spectrometer_instance.general_properties._fit_1 <> 0 Then
 
             'determine the end and start pixel of the valid range of the calibrated output_data
@@ -237,7 +237,11 @@ Partial Public Class GUI
                 Parallel.Invoke(New Action() {Sub() dark_measurement_data_processing(instance_uv_vis_spectrometer),
                                               Sub() dark_measurement_data_processing(instance_nir_spectrometer)})
             Catch ex As Exception
-                MsgBox("")
+                MsgBox(ex.GetBaseException().Message, MsgBoxStyle.Exclamation)
+                If bool_timed_temperature_possible Then
+                    resume_temperature_thread()
+                End If
+                Exit Sub
             End Try
             Dim number_of_received_bytes As Integer
             ' Shows the total bytes received from both devices.
