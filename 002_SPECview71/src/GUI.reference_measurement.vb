@@ -75,7 +75,7 @@ Partial Public Class GUI
             If bool_simple_mode Then
                 'single spectrometer operation
                 'LED (dual spectrometer) View operation
-                If dividedView And isBASkit And instance_common_spectrometer.reference_output_from_spectrometer2 IsNot Nothing Then
+                If dividedView And isBASkit And instance_common_spectrometer.dark_output_from_spectrometer2 IsNot Nothing Then
                     plot2LedView(series_name, "", _
                                 instance_common_spectrometer.x_axis_pixel_buffer, instance_common_spectrometer.dark_output_from_spectrometer, _
                                 instance_common_spectrometer.x_axis_pixel_buffer, instance_common_spectrometer.dark_output_from_spectrometer2)
@@ -177,8 +177,12 @@ Partial Public Class GUI
                         Sub() reference_measurement_data_processing(instance_nir_spectrometer, NIR_SC30T))
             Catch ex As Exception
                 ' A failure in either branch arrives here as one exception. After the message,
-                ' execution goes on to plotting with whatever the buffers hold.
-                MsgBox("")
+                ' the measurement is abandoned without plotting or storing.
+                MsgBox(ex.GetBaseException().Message, MsgBoxStyle.Critical, "specview 7.2")
+                If bool_timed_temperature_possible Then
+                    Call resume_temperature_thread()
+                End If
+                Exit Sub
             End Try
             'includes automatic generation of file header
             Dim total_bytes_result As Integer = instance_uv_vis_spectrometer.hardware_interface.total_bytes_received + instance_nir_spectrometer.hardware_interface.total_bytes_received
