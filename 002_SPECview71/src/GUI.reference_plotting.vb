@@ -158,10 +158,10 @@ Partial Public Class GUI
                 plot(series_name(0), instance_common_spectrometer.x_axis_pixel_buffer_with_SG, instance_common_spectrometer.y_axis_plot_temp)
             ElseIf bool_extended_mode Then
                 If dividedView = False Then
-                    data_binding_pixelsXY(instance_uv_vis_spectrometer.x_axis_wavelength_buffer_with_SG, instance_nir_spectrometer.x_axis_wavelength_buffer_with_SG, instance_uv_vis_spectrometer.y_axis_plot_temp, instance_nir_spectrometer.y_axis_plot_temp)
+                    data_binding_pixelsXY(instance_uv_vis_spectrometer.x_axis_pixel_buffer_with_SG, instance_nir_spectrometer.x_axis_pixel_buffer_with_SG, instance_uv_vis_spectrometer.y_axis_plot_temp, instance_nir_spectrometer.y_axis_plot_temp)
                     plot(series_name(0), plot_data_X, plot_data_Y)
                 Else
-                    plot2(series_name, "", instance_uv_vis_spectrometer.x_axis_wavelength_buffer_with_SG, instance_uv_vis_spectrometer.y_axis_plot_temp, instance_nir_spectrometer.x_axis_wavelength_buffer_with_SG, instance_nir_spectrometer.y_axis_plot_temp)
+                    plot2(series_name, "", instance_uv_vis_spectrometer.x_axis_pixel_buffer_with_SG, instance_uv_vis_spectrometer.y_axis_plot_temp, instance_nir_spectrometer.x_axis_pixel_buffer_with_SG, instance_nir_spectrometer.y_axis_plot_temp)
                 End If
             End If
         End If
