@@ -102,14 +102,18 @@ Partial Public Class GUI
 
             ' Both devices are processed at the same time on pool threads; the shown steps write
             ' to the instance and wrapper passed in but read the same shared settings. An
-            ' exception from either is caught here, an empty message box is shown, and plotting
-            ' and export below still run.
+            ' exception from either is caught here, its message is shown, and plotting and
+            ' export below are skipped.
             Try
                 Parallel.Invoke(Sub() sample_measurement_data_processing(instance_uv_vis_spectrometer, VIS_SC30T),
                                Sub() sample_measurement_data_processing(instance_nir_spectrometer, NIR_SC30T)
                                )
             Catch ex As Exception
-                MsgBox("")
+                MsgBox(ex.GetBaseException().Message)
+                If bool_timed_temperature_possible = True Then
+                    resume_temperature_thread()
+                End If
+                Exit Sub
             End Try
 
             ' Byte count shown is the sum over both devices' hardware interfaces.
@@ -234,7 +238,7 @@ Partial Public Class GUI
                         temp_data_buffer_minus_dark(i) = spectrometer_instance.light_output_from_spectrometer(i) - spectrometer_instance.dark_output_from_spectrometer(i)
                     Else
                         'Else take it from the light_output_from_spectrometer2 - dark_output_from_spectrometer2 
-                        If spectrometer_instance.light_output_from_spectrometer2.Length > 0 Then
+                        If Not spectrometer_instance.light_output_from_spectrometer2 Is Nothing AndAlso spectrometer_instance.light_output_from_spectrometer2.Length > 0 Then
                             temp_data_buffer_minus_dark(i) = spectrometer_instance.light_output_from_spectrometer2(i) - spectrometer_instance.dark_output_from_spectrometer2(i)
                         Else
                             If dividedView = True Then
