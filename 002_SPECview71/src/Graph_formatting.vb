@@ -240,7 +240,7 @@ Public Class graph_formatting
             End If
             ' The decimal places are appended as text. Number with 2 gives "f2", so 1234.5 shows
             ' as 1234.50. Scientific with 3 gives "e3", so 1234 shows as 1.234e+003.
-            format = format + cb_xaxis_decimal_places.SelectedItem.ToString
+            format = format + Convert.ToString(cb_xaxis_decimal_places.SelectedItem)
             GUI.Chart1.ChartAreas(0).AxisX.LabelStyle.Format = format
             GUI.Chart1.ChartAreas(0).AxisX.LabelStyle.Format = format
             GUI.zg1.GraphPane.XAxis.Scale.Format = format
@@ -256,7 +256,7 @@ Public Class graph_formatting
             ElseIf cb_yaxis_style.SelectedItem = cb_yaxis_style.Items(1) Then
                 format = "e"
             End If
-            format = format + cb_yaxis_decimal_places.SelectedItem.ToString
+            format = format + Convert.ToString(cb_yaxis_decimal_places.SelectedItem)
             GUI.Chart1.ChartAreas(0).AxisY.LabelStyle.Format = format
             GUI.zg1.GraphPane.YAxis.Scale.Format = format
         End If
