@@ -47,6 +47,9 @@ Public Class Image_sensor
                 tab_sensor_settings.TabPages.Add(GUI.Image_sensor_tab_uv_vis)
             ElseIf dev_type.Contains("24") Then
                 tab_sensor_settings.TabPages.Add(GUI.Image_sensor_tab_nir)
+            Else
+                renew_tab_pages = False
+                Exit Function
             End If
 
             ' Reads TabPages(0), so this relies on one of the two prefixes having added a page.
@@ -194,14 +197,18 @@ Public Class Image_sensor
 
     Private Sub flash_pixel_binning()
 
-        ' Simple mode writes only the value from the first tab; extended mode writes both devices,
-        ' whichever tabs were added.
+        ' Simple mode writes only the value from the first tab; extended mode writes each device
+        ' whose electronics report SDCM3.
         If GUI.bool_simple_mode Then
             GUI.instance_common_spectrometer.firmware_interface.set_pixel_binning(get_user_set_pixel_binning, GUI.instance_common_spectrometer)
 
         ElseIf GUI.bool_extended_mode Then
-            GUI.instance_uv_vis_spectrometer.firmware_interface.set_pixel_binning(CStr(cmb_pixel_binning_uv_vis.SelectedItem), GUI.instance_uv_vis_spectrometer)
-            GUI.instance_nir_spectrometer.firmware_interface.set_pixel_binning(CStr(cmb_pixel_binning_nir.SelectedItem), GUI.instance_nir_spectrometer)
+            If GUI.instance_uv_vis_spectrometer.general_properties._electronic_type_and_version.Contains("SDCM3") Then
+                GUI.instance_uv_vis_spectrometer.firmware_interface.set_pixel_binning(CStr(cmb_pixel_binning_uv_vis.SelectedItem), GUI.instance_uv_vis_spectrometer)
+            End If
+            If GUI.instance_nir_spectrometer.general_properties._electronic_type_and_version.Contains("SDCM3") Then
+                GUI.instance_nir_spectrometer.firmware_interface.set_pixel_binning(CStr(cmb_pixel_binning_nir.SelectedItem), GUI.instance_nir_spectrometer)
+            End If
         End If
     End Sub
 
@@ -211,8 +218,12 @@ Public Class Image_sensor
             GUI.instance_common_spectrometer.firmware_interface.set_oversampling(get_user_set_oversampling, GUI.instance_common_spectrometer)
 
         ElseIf GUI.bool_extended_mode Then
-            GUI.instance_uv_vis_spectrometer.firmware_interface.set_oversampling(CStr(cmb_oversampling_uv_vis.SelectedItem), GUI.instance_uv_vis_spectrometer)
-            GUI.instance_nir_spectrometer.firmware_interface.set_oversampling(CStr(cmb_oversampling_nir.SelectedItem), GUI.instance_nir_spectrometer)
+            If GUI.instance_uv_vis_spectrometer.general_properties._electronic_type_and_version.Contains("SDCM3") Then
+                GUI.instance_uv_vis_spectrometer.firmware_interface.set_oversampling(CStr(cmb_oversampling_uv_vis.SelectedItem), GUI.instance_uv_vis_spectrometer)
+            End If
+            If GUI.instance_nir_spectrometer.general_properties._electronic_type_and_version.Contains("SDCM3") Then
+                GUI.instance_nir_spectrometer.firmware_interface.set_oversampling(CStr(cmb_oversampling_nir.SelectedItem), GUI.instance_nir_spectrometer)
+            End If
         End If
     End Sub
 
