@@ -440,7 +440,7 @@ Module Load_gui_defaults
         GUI.tbar_connect.Enabled = True
         GUI.mbar_connect.Enabled = True
         GUI.tbar_disconnect.Enabled = False
-        GUI.mbar_disconnect.Enabled = True
+        GUI.mbar_disconnect.Enabled = False
 
         GUI.tbar_dark.Enabled = False
         GUI.tbar_reference.Enabled = False
@@ -899,7 +899,8 @@ Module Load_gui_defaults
                 GUI.cb_digital_gain_uv.Enabled = True
                 GUI.trb_analog_gain_uv.Enabled = True
                 GUI.lb_analog_gain_display_uv.Enabled = True
-            ElseIf operating_master_spectrometer = enum_master_spectrometer.NIR Or operating_master_spectrometer = enum_master_spectrometer.None Then
+            End If
+            If operating_master_spectrometer = enum_master_spectrometer.NIR Or operating_master_spectrometer = enum_master_spectrometer.None Then
                 GUI.tb_integration_time_nir.Enabled = True
                 GUI.tb_average_scan_nir.Enabled = True
                 GUI.cb_digital_gain_nir.Enabled = True
