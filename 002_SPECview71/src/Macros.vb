@@ -88,7 +88,7 @@ Public Class Macros
     Private Sub bt_macro_send_Click(sender As Object, e As EventArgs) Handles bt_macro_send.Click
 
         ' A count above 1 means there is at least one real command besides "Add".
-        If cmb_macro_cmd.Items.Count > 1 Then
+        If cmb_macro_cmd.Items.Count > 1 AndAlso cmb_macro_cmd.SelectedItem IsNot Nothing Then
 
             Console_SPECview.tb_send.Text = cmb_macro_cmd.SelectedItem.ToString
             Console_SPECview.bt_send.PerformClick()
