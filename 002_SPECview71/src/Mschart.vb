@@ -597,12 +597,12 @@ Module Mschart
     ''' <remarks></remarks>
     Private Sub Mschart_operations_before_plotting(ByVal newseries As String)
 
-        ' In divided view only names containing "VIS" trigger the clear. The NIR series added
-        ' right after is therefore kept alongside it.
+        ' In divided view only the first series name, which contains "VIS", triggers the clear.
+        ' The second series added right after is therefore kept alongside it.
         If GUI.cb_clear_graph.SelectedItem = "Always" Then
 
             If GUI.dividedView Then
-                If newseries.Contains("VIS") Then
+                If newseries.Contains("VIS") AndAlso newseries = Mschart.newseries(0) Then
                     GUI.Chart1.Series.Clear()
                 End If
             Else
@@ -753,8 +753,8 @@ Module Mschart
 
         Dim inf_or_nan_cont As Boolean = False
 
-        If GUI.Chart1.Series.Contains(GUI.Chart1.Series.FindByName(series_name(0))) Then
-            GUI.Chart1.Series(series_name(0)).Points.Clear()
+        If GUI.Chart1.Series.Contains(GUI.Chart1.Series.FindByName(series_name(0) + addString)) Then
+            GUI.Chart1.Series(series_name(0) + addString).Points.Clear()
             ' Same replacement rule as the single-view plot, applied separately to the VIS and NIR
             ' arrays. The flag is shared, so one message covers both.
             For i = 0 To y_vis_value.Length - 1
@@ -776,7 +776,7 @@ Module Mschart
             Next
         End If
 
-        If GUI.Chart1.Series.Contains(GUI.Chart1.Series.FindByName(series_name(1))) Then
+        If GUI.Chart1.Series.Contains(GUI.Chart1.Series.FindByName(series_name(1) + addString)) Then
             GUI.Chart1.Series(series_name(1) + addString).Points.Clear()
             For i = 0 To y_nir_value.Length - 1
                 If (Double.IsInfinity(y_nir_value(i)) Or Double.IsNaN(y_nir_value(i))) Then
@@ -805,7 +805,7 @@ Module Mschart
         End If
 
         MSchart_data_logger(x_vis_value, y_vis_value, True)
-        MSchart_data_logger(x_nir_value, y_nir_value, True)
+        MSchart_data_logger(x_nir_value, y_nir_value, False)
 
     End Sub
 
@@ -967,24 +967,26 @@ Module Mschart
             Next
             Array.Sort(sorted_point)
 
-            ' If every value is NaN or Inf, neither loop finds a value, and the Y limits are set
-            ' from whatever the module fields already hold.
+            ' If every value is NaN or Inf, neither loop finds a value, and the Y limits are left
+            ' as they are.
+            Dim min_y As Double = GUI.Chart1.ChartAreas(0).AxisY.Minimum
+            Dim max_y As Double = GUI.Chart1.ChartAreas(0).AxisY.Maximum
             For i = 0 To sorted_point.Length - 1
                 If Not (Double.IsInfinity(sorted_point(i)) Or Double.IsNaN(sorted_point(i))) Then
-                    min_point.YValues(0) = sorted_point(i)
+                    min_y = sorted_point(i)
                     Exit For
                 End If
-            Next                                                                    'writing value to min_point.YValues(0)
+            Next                                                                    'writing value to min_y
 
             For i = sorted_point.Length - 1 To 0 Step -1
                 If Not (Double.IsInfinity(sorted_point(i)) Or Double.IsNaN(sorted_point(i))) Then
-                    max_point.YValues(0) = sorted_point(i)
+                    max_y = sorted_point(i)
                     Exit For
                 End If
-            Next                                                                    'writing value to max_point.YValues(0)
+            Next                                                                    'writing value to max_y
 
-            GUI.Chart1.ChartAreas(0).AxisY.Maximum = max_point.YValues(0)
-            GUI.Chart1.ChartAreas(0).AxisY.Minimum = min_point.YValues(0)
+            GUI.Chart1.ChartAreas(0).AxisY.Maximum = max_y
+            GUI.Chart1.ChartAreas(0).AxisY.Minimum = min_y
 
         End If
 
