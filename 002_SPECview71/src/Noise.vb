@@ -129,12 +129,12 @@ Module Noise
 
                 If snr_or_sd Then
                     snr_rms = calculate_rms(snr_buffer, _
-                                            spectrometer_instance.dark_output_from_spectrometer_restructured.Length - 1, _
+                                            spectrometer_instance.dark_output_from_spectrometer_restructured.Length, _
                                             snr_rms_min,
                                             snr_rms_max)
                 Else
                     rms = calculate_rms(st_dev, _
-                                        spectrometer_instance.dark_output_from_spectrometer_restructured.Length - 1, _
+                                        spectrometer_instance.dark_output_from_spectrometer_restructured.Length, _
                                         rms_min,
                                         rms_max)
                 End If
