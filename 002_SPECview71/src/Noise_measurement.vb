@@ -25,12 +25,12 @@ Public Class Noise_measurement
     Private Sub check_noise_statistic_count()
         Dim total_noise_measurement As Integer
 
-        ' On a failed parse TryParse leaves the count at 0, so the check below rejects it.
+        ' On a failed parse the warning is shown once and the count is not checked below.
         If Integer.TryParse(tb_noise.Text, total_noise_measurement) Then
             total_noise_measurement = Convert.ToInt32(tb_noise.Text)
         Else
             MsgBox("Minimum measurement count is 3", MsgBoxStyle.Information)
-
+            Exit Sub
         End If
 
         ' Three is the least count because Noise works out no statistics before the third
