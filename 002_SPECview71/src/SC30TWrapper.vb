@@ -138,9 +138,8 @@ Friend Class SC30TWrapper
                 fileName = fileName + i.ToString
                 outFileN = fileName + ".txt"
             Loop While System.IO.File.Exists(outFileN)
-            ' This always writes indices 0 to DS_Length - 1, whatever the length of the given
-            ' spectrum.
-            retFlag = SafeNativeMethods.saveOutput(outFileN, spectrum, 0, DS_Length - 1)
+            ' This writes indices 0 to the last index of the given spectrum.
+            retFlag = SafeNativeMethods.saveOutput(outFileN, spectrum, 0, spectrum.Length - 1)
         Catch ex As Exception
             MsgBox("Error in SC30T safe File before Calculation:" + ex.ToString, MsgBoxStyle.Exclamation, "SPECview 7.2")
         End Try
@@ -291,13 +290,14 @@ Friend Class SC30TWrapper
 
 
                     ' In VB, Dim x(n) creates n + 1 elements, which is why DS_LengthA + 1 is
-                    ' passed as the buffer length in the calls below.
+                    ' passed as the buffer length to getRightAlpha and recalcAlpha_ToFile below.
                     Dim CompSpecTruncatet(DS_LengthA) As Single
                     ' The reference is resampled onto the matrix axis by its own wavelength axis.
                     ' The measured spectrum below is mapped through the polynomial instead.
                     If DS_LengthA <> SampleCompSpectrumY.Length Then
-                        If SafeNativeMethods.TruncateSpecToA_withX(SampleCompSpectrumY, SampleCompSpectrumX, SampleCompSpectrumY.Length + 1, Xmsm, DS_LengthA + 1, CompSpecTruncatet) <> 1 Then
+                        If SafeNativeMethods.TruncateSpecToA_withX(SampleCompSpectrumY, SampleCompSpectrumX, SampleCompSpectrumY.Length, Xmsm, DS_LengthA, CompSpecTruncatet) <> 1 Then
                             MsgBox("Error in Truncate sample Ref Spectrum to A- " + vbTab + "SC30T", MsgBoxStyle.Information, "SPECview 7")
+                            Return outA2
                         End If
                     Else
                         CompSpecTruncatet = SampleCompSpectrumY
@@ -311,8 +311,9 @@ Friend Class SC30TWrapper
                         Dim msm_pfit2 As Double = MSMInstance.general_properties._fit_2
                         Dim msm_pfit3 As Double = MSMInstance.general_properties._fit_3
 
-                        If SafeNativeMethods.TruncateSpecToA(InputSpectrumY, InputSpectrumY.Length + 1, CSng(msm_pfit0), CSng(msm_pfit1), CSng(msm_pfit2), CSng(msm_pfit3), Xmsm, DS_LengthA + 1, truncateInputSpectrum) <> 1 Then
+                        If SafeNativeMethods.TruncateSpecToA(InputSpectrumY, InputSpectrumY.Length, CSng(msm_pfit0), CSng(msm_pfit1), CSng(msm_pfit2), CSng(msm_pfit3), Xmsm, DS_LengthA, truncateInputSpectrum) <> 1 Then
                             MsgBox("Error in Truncate measured sample Spectrum to A- " + vbTab + "SC30T", MsgBoxStyle.Information, "SPECview 7")
+                            Return outA2
                         End If
                     Else
                         truncateInputSpectrum = InputSpectrumY
@@ -332,8 +333,10 @@ Friend Class SC30TWrapper
 
                         fdlg.Filter = "txt files (*.txt)|*.txt|All files (*.*)|*.*"
                         fdlg.FilterIndex = 1
-                        ' The dialog result is not checked. Whatever FileName holds is passed on.
-                        fdlg.ShowDialog()
+                        ' The calculation runs only when a file name is confirmed in the dialog.
+                        If fdlg.ShowDialog() <> DialogResult.OK Then
+                            Return outA2
+                        End If
 
                         Dim alphaAll(DS_LengthA) As Single
                         Dim CalcRetFlag As Integer = SafeNativeMethods.recalcAlpha_ToFile(matrix, DS_LengthA + 1, truncateInputSpectrum, CompSpecTruncatet, fdlg.FileName, alphaAll)
