@@ -27,7 +27,8 @@ Public Class SC30_settings
         Else
             GUI.sc30_dia_iteration = Convert.ToInt32(tb_iteration.Text)
         End If
-        If Not Single.TryParse(tb_corr_factor.Text, intValues) Then
+        Dim singleValue As Single = 0
+        If Not Single.TryParse(tb_corr_factor.Text, singleValue) Then
             MsgBox("Invalid input - " & vbTab & "SC30 correction factor", MsgBoxStyle.Information, "SPECview 7")
         Else
             GUI.sc30_dia_corr_factor = Convert.ToSingle(tb_corr_factor.Text)
