@@ -378,6 +378,7 @@ Public Class SDCM2
         temp = device.hardware_interface.receive_data()
 
         temp = Process_output_string(temp, "Get ADC sleep")
+        If temp Is Nothing Then Return "Off"
         ' Tested in this order, so a reply containing a 1 reads as On. Any reply without a 1 reads
         ' as Off.
         If temp.Contains("1") Then
@@ -690,8 +691,8 @@ Public Class SDCM2
 
     ' sets the gain value of the spectrometer ADC module
     Public Function set_adc_gain(ByVal value As String, ByRef device As spectrometer_communication) As Boolean Implements firmware_interface.set_adc_gain
-        ' Terminated with a carriage return. The code waits for 3 bytes, and only a single ACK
-        ' byte counts as success.
+        ' Terminated with a carriage return. The code waits for 3 bytes, and a reply starting
+        ' with ACK counts as success.
         device.hardware_interface.send_data(_cmd_list.set_cmd_adc_gain & value & Chr(13))
         device.hardware_interface.wait_for_data(standard_wait_length_for_set_commands, device.hardware_interface.data_rate)
         temp_by = {}
@@ -954,7 +955,7 @@ Public Class SDCM2
         temp_by = device.hardware_interface.receive_data_bytes
 
         If temp_by.Length >= 1 Then
-            If temp_by(0).ToString.Contains("6") Then Return True Else Return False
+            If temp_by(0) = 6 Then Return True Else Return False
         Else
             Return False
         End If
@@ -990,12 +991,12 @@ Public Class SDCM2
         temp_by = device.hardware_interface.receive_data_bytes
 
         Dim i As Integer = 0
-        ' If the reply has fewer than 3 bytes, the array keeps _pixel_per_line zero entries.
+        ' If the reply has fewer than 6 bytes, the array keeps _pixel_per_line zero entries.
         ' Otherwise ReDim Preserve below sizes it to one entry per received byte pair from offset
-        ' 2 on.
+        ' 2 on, leaving out the last two bytes.
         ReDim device.light_output_from_spectrometer(device.general_properties._pixel_per_line - 1)
         ' recall byte 1 and 2 contain the check sum data while the last two bytes is the FC
-        For index As Integer = 3 To temp_by.Length - 1 Step 2
+        For index As Integer = 3 To temp_by.Length - 3 Step 2
             ReDim Preserve device.light_output_from_spectrometer(i)
             ' Low byte first. For example bytes 52 and 18 give 52 + 18*256 = 4660.
             device.light_output_from_spectrometer(i) = temp_by(index - 1) + temp_by(index) * 256
@@ -1021,11 +1022,12 @@ Public Class SDCM2
         temp_by = {}
         temp_by = device.hardware_interface.receive_data_bytes
         Dim i As Integer = 0
-        ' If the reply has fewer than 3 bytes, the array keeps _pixel_per_line zero entries.
-        ' Otherwise ReDim Preserve sizes it to one entry per byte pair from offset 2 on.
+        ' If the reply has fewer than 6 bytes, the array keeps _pixel_per_line zero entries.
+        ' Otherwise ReDim Preserve sizes it to one entry per byte pair from offset 2 on, leaving
+        ' out the last two bytes.
         ReDim device.dark_output_from_spectrometer(device.general_properties._pixel_per_line - 1)
         ' recall byte 1 and 2 contain the check sum data while the last two bytes is the FC
-        For index As Integer = 3 To temp_by.Length - 1 Step 2
+        For index As Integer = 3 To temp_by.Length - 3 Step 2
             ReDim Preserve device.dark_output_from_spectrometer(i)
             device.dark_output_from_spectrometer(i) = temp_by(index - 1) + temp_by(index) * 256
             ' the above operation combines the 2 bytes into one 16 bit number
@@ -1039,14 +1041,14 @@ Public Class SDCM2
 
     ''' <summary>
     ''' Adds the ASCII codes of the block into a UInt16, then appends the two sum bytes after the
-    ''' data. The sum must stay within 65535. For example 1024 '*' characters (42 each) give 43008.
+    ''' data. The sum wraps at 65536. For example 1024 '*' characters (42 each) give 43008.
     ''' </summary>
     Private Sub estimate_check_sum(ByRef value As String, ByRef data_to_send() As Byte)
         Dim data_bytes() As Byte = System.Text.Encoding.ASCII.GetBytes(value)
         Dim checksum As UInt16 = 0
         Dim field_bytes() As Byte
         For index As Integer = 0 To data_bytes.Length - 1
-            checksum += data_bytes(index)
+            checksum = CUShort((CInt(checksum) + data_bytes(index)) And &HFFFF)
         Next
 
         ' BitConverter uses the machine byte order, low byte first on Windows PCs. For example
@@ -1071,7 +1073,7 @@ Public Class SDCM2
         temp_by = {}
         temp_by = device.hardware_interface.receive_data_bytes
         If temp_by.Length >= 1 Then
-            If temp_by(0).ToString.Contains("6") Then Return True Else Return False
+            If temp_by(0) = 6 Then Return True Else Return False
         Else
             Return False
         End If
@@ -1088,9 +1090,9 @@ Public Class SDCM2
 
     ' checks if the electronic device responds with an acknowledgement after the completion of the set command
     Private Function check_for_acknowledgement() As Boolean
-        ' Success needs a reply of exactly one byte equal to 6 (ASCII ACK). Any other reply gives
+        ' Success needs a reply whose first byte equals 6 (ASCII ACK). Any other reply gives
         ' the Boolean default, False.
-        If temp_by.Length = 1 Then If temp_by(0) = 6 Then Return True Else Return False
+        If temp_by.Length >= 1 Then If temp_by(0) = 6 Then Return True Else Return False
     End Function
 
     ''' <summary>
@@ -1181,11 +1183,11 @@ Public Class SDCM2
 
         If comment_data.Contains("NIR") Then
             ' Exactly 30 characters after "DEFPIXEL:" are split on ";". ReDim Preserve inside the
-            ' loop leaves one entry per field, so the five reads below need at least five fields.
+            ' loop grows the array only past five entries, so missing fields keep -1.
             comment_line = comment_data.Substring(comment_data.IndexOf("DEFPIXEL:") + 9, 30)
             comment_lines = comment_line.Split(";")
             For index As Integer = 0 To comment_lines.Length - 1
-                ReDim Preserve defective_pixel(index)
+                If index > 4 Then ReDim Preserve defective_pixel(index)
                 If Not Integer.TryParse(comment_lines(index), defective_pixel(index)) Then defective_pixel(index) = -1 Else defective_pixel(index) = Convert.ToInt32(comment_lines(index))
             Next
         End If

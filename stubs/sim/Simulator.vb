@@ -213,8 +213,8 @@ Module Simulator
     End Function
 
     ''' <summary>
-    ''' "*meas:dark|light &lt;ms&gt; &lt;averages&gt; 1": a header (4 bytes on SDCM4, else 2) and one
-    ''' little-endian UInt16 per pixel. Dark is an offset growing with the integration time plus noise
+    ''' "*meas:dark|light &lt;ms&gt; &lt;averages&gt; 1": a header (4 bytes on SDCM4, else 2), one
+    ''' little-endian UInt16 per pixel and, on BIM and SDCM2, two trailing bytes (hour and minute). Dark is an offset growing with the integration time plus noise
     ''' shrinking with the averages; light adds a 3000 K lamp over the wavelength fit (the blue LED
     ''' while a BASkit's GPIO 7 is high).
     ''' </summary>
@@ -227,7 +227,8 @@ Module Simulator
         Dim fit = Enumerable.Range(0, 5).Select(Function(i) Double.Parse(state("fit" & i), NumberStyles.Float, inv)).ToArray
         Dim pixels = CInt(state("pix"))
         Dim header = If(electronics = "sdcm4" OrElse electronics = "baskit", 4, 2)
-        Dim reply(header + 2 * pixels - 1) As Byte
+        Dim trailer = If(sdcm, 0, 2)
+        Dim reply(header + 2 * pixels + trailer - 1) As Byte
         For px = 0 To pixels - 1
             Dim counts = 800 + 0.5 * tint + gauss() * 6 / Math.Sqrt(aver)
             If q.StartsWith("*meas:light") Then
@@ -238,6 +239,7 @@ Module Simulator
             reply(header + 2 * px) = CByte(v And 255)
             reply(header + 2 * px + 1) = CByte(v >> 8)
         Next
+        If trailer > 0 Then reply(reply.Length - 2) = CByte(Now.Hour) : reply(reply.Length - 1) = CByte(Now.Minute)
         Return reply
     End Function
 
