@@ -63,11 +63,11 @@ Public Class Temperature_control
             ' load.
             If temperature_temp <> old_nominal_temperature Then
                 If GUI.bool_simple_mode Then
-                    ' "#.#" sends one decimal, e.g. 12.34 becomes "12.3". Simple mode wins if both
+                    ' "0.#" sends one decimal, e.g. 12.34 becomes "12.3". Simple mode wins if both
                     ' mode flags are set.
-                    GUI.instance_common_spectrometer.firmware_interface.set_reference_temperature(temperature_temp.ToString("#.#"), GUI.instance_common_spectrometer)
+                    GUI.instance_common_spectrometer.firmware_interface.set_reference_temperature(temperature_temp.ToString("0.#"), GUI.instance_common_spectrometer)
                 ElseIf GUI.bool_extended_mode Then
-                    GUI.instance_nir_spectrometer.firmware_interface.set_reference_temperature(temperature_temp.ToString("#.#"), GUI.instance_nir_spectrometer)
+                    GUI.instance_nir_spectrometer.firmware_interface.set_reference_temperature(temperature_temp.ToString("0.#"), GUI.instance_nir_spectrometer)
                 End If
             End If
 
@@ -122,9 +122,10 @@ Public Class Temperature_control
     End Sub
 
     Private Sub check_temperature_readout_interval()
-        If Int32.TryParse(tb_temperature_time_inteval.Text, GUI.temperature_readout_interval) Then
+        Dim interval_temp As Integer = 0
+        If Int32.TryParse(tb_temperature_time_inteval.Text, interval_temp) Then
             ' An interval of 1 is accepted. The unit is seconds, as labelled.
-            If GUI.temperature_readout_interval >= 1 Then
+            If interval_temp >= 1 Then
                 GUI.temperature_readout_interval = Convert.ToInt32(tb_temperature_time_inteval.Text)
                 bool_measurement_continuous_temperature = True
             Else
@@ -196,7 +197,8 @@ Public Class Temperature_control
 
     Private Sub check_temp_log_limit()
         ' Only runs while the log is on.
-        If Int32.TryParse(temp_log_auto_save.Text, GUI.limit_auto_clear_temp_log) Then
+        Dim limit_temp As Integer = 0
+        If Int32.TryParse(temp_log_auto_save.Text, limit_temp) Then
             GUI.limit_auto_clear_temp_log = Convert.ToInt32(temp_log_auto_save.Text)
         Else
             MsgBox("Illegal value in auto-backup limit of temperature log", MsgBoxStyle.Information, "SPECview 7")
