@@ -217,7 +217,7 @@ Public Class Window_list_spectrometers
                         For index = 0 To available_spectrometers.Length - 1
                             ' Each entry of the incoming list that appears in the PnP name adds
                             ' one element to the valid list.
-                            If name.Contains(available_spectrometers(index)) Then
+                            If name.Contains("(" & available_spectrometers(index) & ")") Then
 
                                 ReDim Preserve valid_device_list(valid_device_count)
                                 Dim starting_position As Integer = name.IndexOf("COM")
@@ -285,6 +285,9 @@ Public Class Window_list_spectrometers
         nir_device_count = 0
 
         For index = 0 To list_device_id.Length - 1
+
+            ' Ports whose probe did not finish are left out of the grids.
+            If list_device_id(index) Is Nothing Then Continue For
 
             ' The first matching branch wins, so a type string containing "BIM" is never tested
             ' against the SDCM cases.
