@@ -362,9 +362,10 @@ Module Zed_graph_module
         End If
         If graph_default_settings.bool_auto_y_axis_interval = True Then
             ' The major step is a tenth of the y span, rounded to the nearest whole number with
-            ' ties going to even: a span of 0 to 65535 gives 6554, and a span of 25 gives 2. Any
-            ' span below 5 gives a step of 0.
-            GUI.zg1.GraphPane.YAxis.Scale.MajorStep = Math.Round(Math.Abs(GUI.zg1.GraphPane.YAxis.Scale.Max - GUI.zg1.GraphPane.YAxis.Scale.Min) / 10)
+            ' ties going to even: a span of 0 to 65535 gives 6554, and a span of 25 gives 2. Where
+            ' rounding would give 0, the unrounded tenth of the span is used instead.
+            Dim y_span As Double = Math.Abs(GUI.zg1.GraphPane.YAxis.Scale.Max - GUI.zg1.GraphPane.YAxis.Scale.Min)
+            GUI.zg1.GraphPane.YAxis.Scale.MajorStep = If(Math.Round(y_span / 10) > 0, Math.Round(y_span / 10), y_span / 10)
         End If
         GUI.zg1.Refresh()
         GUI.zg1.AxisChange()
@@ -431,7 +432,8 @@ Module Zed_graph_module
             GUI.zg1.GraphPane.YAxis.Scale.Max = max_all_point.Y
         End If
         If graph_default_settings.bool_auto_y_axis_interval = True Then
-            GUI.zg1.GraphPane.YAxis.Scale.MajorStep = Math.Round(Math.Abs(GUI.zg1.GraphPane.YAxis.Scale.Max - GUI.zg1.GraphPane.YAxis.Scale.Min) / 10)
+            Dim y_span As Double = Math.Abs(GUI.zg1.GraphPane.YAxis.Scale.Max - GUI.zg1.GraphPane.YAxis.Scale.Min)
+            GUI.zg1.GraphPane.YAxis.Scale.MajorStep = If(Math.Round(y_span / 10) > 0, Math.Round(y_span / 10), y_span / 10)
         End If
         GUI.zg1.Refresh()
         GUI.zg1.AxisChange()
@@ -531,19 +533,26 @@ Module Zed_graph_module
         Dim fileName As String
         fileName = System.Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\SPECview"
 
-        ' If the folder cannot be created, the only report is the message box, and execution goes
-        ' on to WriteXml.
+        ' If the folder cannot be created, the message box is shown, the data is put back into
+        ' the live table and nothing is written.
         If Not IO.Directory.Exists(fileName) Then
             Try
                 IO.Directory.CreateDirectory(fileName) 'create directory first
             Catch ex As Exception
                 MsgBox("Failed to create folder SPECview data folder. Please make sure that you have sufficient privilegde to write in My Documents", MsgBoxStyle.Information)
+                GUI.temporary_graph_database.Merge(dt)
+                Exit Sub
             End Try
         End If
 
         ' The name uses dots in the time part because colons are not allowed in Windows file
         ' names. It has one-second resolution, for example yyyy-MM-dd_HH.mm.ss_backup.xml.
         Dim fullFileName_with_date As String = fileName & "\" & start_time.ToString("yyyy-MM-dd") & "_" & start_time.ToString("HH.mm.ss") & "_backup.xml"
+        Dim backup_index As Integer = 1
+        Do While IO.File.Exists(fullFileName_with_date)
+            fullFileName_with_date = fileName & "\" & start_time.ToString("yyyy-MM-dd") & "_" & start_time.ToString("HH.mm.ss") & "_" & backup_index.ToString & "_backup.xml"
+            backup_index += 1
+        Loop
         ds.WriteXml(fullFileName_with_date)
         RaiseEvent event_ZED_update_status_bar("Time required for backup is " & (Now - start_time).TotalSeconds.ToString & " seconds")
         ' In every call shown, dt is this same tep_backup table, so once it has been written its
