@@ -2,7 +2,9 @@ Public Class diff_settings
     Private Sub OK_Button_Click(sender As System.Object, e As System.EventArgs) Handles OK_Button.Click
         ' Items hold the sizes as strings, so the selected text converts straight to the window
         ' size.
-        GUI.differentiation_window_size = Convert.ToInt32(cmb_window.SelectedItem.ToString)
+        If cmb_window.SelectedItem IsNot Nothing Then
+            GUI.differentiation_window_size = Convert.ToInt32(cmb_window.SelectedItem.ToString)
+        End If
         DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Close()
     End Sub
