@@ -620,11 +620,11 @@ Module export_measurement_data
                 status_UV = "Digital gain" & vbTab & "LOW"
             End If
             If GUI.instance_nir_spectrometer.high_digital_gain = True Then
-                status_UV = status_UV & vbTab & "HIGH" & vbNewLine
+                status_UV = status_UV & vbTab & "HIGH"
             ElseIf GUI.instance_nir_spectrometer.low_digital_gain = True Then
-                status_UV = status_UV & vbTab & "LOW" & vbNewLine
+                status_UV = status_UV & vbTab & "LOW"
             End If
-            ss.Write(status_UV)
+            ss.Write(status_UV & vbNewLine)
             ss.Write("Analog gain" & vbTab & GUI.instance_uv_vis_spectrometer.analog_gain.ToString() & vbTab & GUI.instance_nir_spectrometer.analog_gain.ToString() & vbNewLine)
         End If
     End Sub
