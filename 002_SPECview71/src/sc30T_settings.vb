@@ -140,7 +140,7 @@ Public Class SC30T_settings
         End If
 
         Dim electr = detectorComboBox1.SelectedItem
-        If String.IsNullOrEmpty(electr.ToString) Then
+        If electr Is Nothing OrElse String.IsNullOrEmpty(electr.ToString) Then
             MsgBox("Invalid A-Matrix reference set to Detector - please select in ComboBox" + vbTab + "SC30T", MsgBoxStyle.Information, "SPECview 7")
             checkOK = False
         Else
@@ -316,6 +316,7 @@ Public Class SC30T_settings
             Dim sizeXYRefArray As Integer = 0
             If Not ReadRefSampleSpectrum_FileXY(XRefWave, YRefWave, sizeXYRefArray) = 1 Then
                 MsgBox("Error in Read sample Ref Spectrum - " + vbTab + "SC30T", MsgBoxStyle.Information, "SPECview 7")
+                Exit Sub
             End If
             Dim tmp As Single = 0
             Dim MinAlpha2 As Single = 0
@@ -359,7 +360,7 @@ Public Class SC30T_settings
                     noteCalcAlpaLb.Text = "alpha² at limits!"
                     MsgBox("alpha² at limits, change limits and repeat it or maybe alpha² calc. not right?", MsgBoxStyle.Information, "SPECview 7")
                 ElseIf Alpha2 > MinAlpha2 Then
-                    noteCalcAlpaLb.Text = "Alpha² calculated: " + AlphaTextBox4.Text + "!"
+                    noteCalcAlpaLb.Text = "Alpha² calculated: " + Alpha2.ToString + "!"
                 Else
                     ' Only NaN reaches here, because any other value either fails the limit test
                     ' above or is greater than MinAlpha2.
@@ -429,7 +430,7 @@ Public Class SC30T_settings
                         If list_graph_series.cb_graph_list.CheckedItems.Count = 0 Or list_graph_series.cb_graph_list.CheckedItems.Count > 1 Then
                             MsgBox("1. curve as the reference curve is taken cause wrong selection!", MsgBoxStyle.Information)
                         Else
-                            select_spectra = list_graph_series.cb_graph_list.SelectedIndex
+                            select_spectra = list_graph_series.cb_graph_list.CheckedIndices(0)
                         End If
                     End If
                 End If
@@ -510,8 +511,8 @@ Public Class SC30T_settings
     Private Function getHighPoint(ByVal p1 As PointF, ByVal p2 As PointF, ByVal p3 As PointF) As Single
         Dim a As Single = 0
         Dim b As Single = 0
-        a = p1.X * (p3.Y - p2.Y) + p2.X * (p1.Y - p3.Y) + p3.X * (p2.Y - p1.Y) / ((p1.X - p2.X) * (p1.X - p3.X) * (p2.X - p3.X))
-        b = (p2.Y - p1.Y) / (p2.X - p1.X) - a * (p1.X - p2.X)
+        a = (p1.X * (p3.Y - p2.Y) + p2.X * (p1.Y - p3.Y) + p3.X * (p2.Y - p1.Y)) / ((p1.X - p2.X) * (p1.X - p3.X) * (p2.X - p3.X))
+        b = (p2.Y - p1.Y) / (p2.X - p1.X) - a * (p1.X + p2.X)
         Return (-b / (2 * a))
     End Function
 
@@ -609,6 +610,7 @@ Public Class SC30T_settings
             Else
                 If Not Single.TryParse(StartAPixTB.Text, tmp) Then
                     MsgBox("Invalid A-Matrix Start - " + vbTab + "SC30T", MsgBoxStyle.Information, "SPECview 7")
+                    checkOK = False
                 Else
                     StartPix = Convert.ToSingle(StartAPixTB.Text)
                 End If
@@ -738,7 +740,7 @@ Public Class SC30T_settings
     Private Sub percTransmTextBox_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles percTransmTextBox.TextChanged
         Dim perc As Single
         ' Unparsable text leaves the previous AU value shown.
-        If Not Single.TryParse(percTransmTextBox.Text, NumberStyles.Float Or NumberStyles.AllowThousands, CultureInfo.InvariantCulture, perc) Then
+        If Not Single.TryParse(percTransmTextBox.Text.Replace(",", "."), NumberStyles.Float Or NumberStyles.AllowThousands, CultureInfo.InvariantCulture, perc) Then
             Exit Sub
         End If
         ' Converts the minimum transmission in percent to absorbance, AU = -log10(T/100). 0.1 %
