@@ -627,7 +627,7 @@ Partial Public Class spectrometer_properties
         ' prefix in the pattern yyyy_MM_dd_hhmmss_, then the new line is written under the old
         ' name. With no earlier file, nothing is saved.
         Dim file_name As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) + "\SPECview\67" + comment_line(7) + "_comment.txt"
-        If File.Exists(file_name) Then
+        If bool_flashed AndAlso File.Exists(file_name) Then
             Dim t_now As Date = Now
             My.Computer.FileSystem.RenameFile(file_name, t_now.ToString("yyyy_MM_dd_hhmmss_") + "67" + comment_line(7) + "_comment.txt")
             File.WriteAllText(file_name, _comment_line)
@@ -741,7 +741,7 @@ Partial Public Class spectrometer_properties
 
         ' Pads with "*" toward the 1024-character block. Nothing is appended once the line is
         ' already longer than 1024 characters.
-        For m = _comment_line.Length To 1024
+        For m = _comment_line.Length To 1023
             _comment_line = _comment_line + "*"
         Next
 
@@ -757,7 +757,7 @@ Partial Public Class spectrometer_properties
 
         ' Same file handling as the UV-VIS handler, with the "24" prefix.
         Dim file_name As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) + "\SPECview\24" + comment_line(7) + "_comment.txt"
-        If File.Exists(file_name) Then
+        If bool_flashed AndAlso File.Exists(file_name) Then
             Dim t_now As Date = Now
             My.Computer.FileSystem.RenameFile(file_name, t_now.ToString("yyyy_MM_dd_hhmmss_") + "24" + comment_line(7) + "_comment.txt")
             File.WriteAllText(file_name, _comment_line)
