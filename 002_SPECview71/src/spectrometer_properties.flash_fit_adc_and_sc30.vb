@@ -415,11 +415,14 @@ Partial Public Class spectrometer_properties
             final_sc30_dataset.Replace(good_conversion, "")
         Next
 
-        ' The entered value is a local copy used only for the padding length; the caller still
-        ' passes the stored section value to set_SC30_dataset. Cancel returns an empty string, and
-        ' that or any non-integer entry makes Convert.ToInt32 throw FormatException.
+        ' The entered value sets the padding length and is stored as the section value, which the
+        ' caller then passes to set_SC30_dataset. Cancel returns an empty string, and that or any
+        ' non-integer entry makes Convert.ToInt32 throw FormatException.
         If section_size = 0 Then
             section_size = Convert.ToInt32(InputBox("Please enter the size of SC30 dataset sections" + Chr(13) + Chr(10) + "Please enter a valid integer", "SPECview 7", "8"))
+            Dim comment_properties As struct_spectrometer_comment = spectrometer_instance.format_converted_comment_line_properties
+            comment_properties.section = section_size
+            spectrometer_instance.format_converted_comment_line_properties = comment_properties
         End If
 
         ' The target length is (section + 1) blocks of characters. Example: section 8 on SDCM3

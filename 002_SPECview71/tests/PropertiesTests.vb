@@ -170,7 +170,8 @@ Public Class PropertiesTests
                 Ctl(Of Button)(f, "bt_Sc30_flash_" & tab).PerformClick()
                 status = Ctl(Of Label)(f, "lb_sc30_flash_" & tab).Text
             End Sub)
-            Assert.Equal("Section: (0/0) succeded", status)
+            ' the entered section count (8) is the one flashed
+            Assert.Equal("Section: (8/8) succeded", status)
             Dim sc30 = Stored("sc30_0")
             Assert.Equal(block, sc30.Length)
             Assert.Equal("400;0.98;C;401;0.97;C;" & New String("*"c, block - 22), sc30)
