@@ -270,59 +270,62 @@ Partial Public Class GUI
         ' Ends when continuous mode is switched off, or when the timing_maintainence call at the
         ' end of a cycle, with delta_T_time, leaves the flag False. Cancellation is not checked
         ' inside the loop.
-        While bool_continuous_mode = True And bool_LED_heating_time = True
+        Try
+            While bool_continuous_mode = True And bool_LED_heating_time = True
 
-            ' Restarted each cycle, so the reported reaction time covers the measurement,
-            ' processing, the continuouswaitTime sleep and the plotting of one cycle. With a 500
-            ' ms wait it never shows less than 500 ms. The temperature reading is not included.
-            t_start = Now
+                ' Restarted each cycle, so the reported reaction time covers the measurement,
+                ' processing, the continuouswaitTime sleep and the plotting of one cycle. With a 500
+                ' ms wait it never shows less than 500 ms. The temperature reading is not included.
+                t_start = Now
 
-            If bool_simple_mode Then
+                If bool_simple_mode Then
 
-                instance_common_spectrometer.firmware_interface.light_measurement(instance_common_spectrometer)
-                irradiance_measurement_data_processing(instance_common_spectrometer, ComSC30T)
+                    instance_common_spectrometer.firmware_interface.light_measurement(instance_common_spectrometer)
+                    irradiance_measurement_data_processing(instance_common_spectrometer, ComSC30T)
 
-            ElseIf bool_extended_mode Then
+                ElseIf bool_extended_mode Then
 
-                ' Both instruments measure at the same time. Parallel.Invoke returns only when
-                ' both finish, so the processing below starts with both spectra in place. Each
-                ' instrument is processed with its own SC30T wrapper.
-                Parallel.Invoke(Sub() instance_uv_vis_spectrometer.firmware_interface.light_measurement(instance_uv_vis_spectrometer), _
-                        Sub() instance_nir_spectrometer.firmware_interface.light_measurement(instance_nir_spectrometer))
+                    ' Both instruments measure at the same time. Parallel.Invoke returns only when
+                    ' both finish, so the processing below starts with both spectra in place. Each
+                    ' instrument is processed with its own SC30T wrapper.
+                    Parallel.Invoke(Sub() instance_uv_vis_spectrometer.firmware_interface.light_measurement(instance_uv_vis_spectrometer), _
+                            Sub() instance_nir_spectrometer.firmware_interface.light_measurement(instance_nir_spectrometer))
 
-                Parallel.Invoke(Sub() irradiance_measurement_data_processing(instance_uv_vis_spectrometer, VIS_SC30T), _
-                                Sub() irradiance_measurement_data_processing(instance_nir_spectrometer, NIR_SC30T))
+                    Parallel.Invoke(Sub() irradiance_measurement_data_processing(instance_uv_vis_spectrometer, VIS_SC30T), _
+                                    Sub() irradiance_measurement_data_processing(instance_nir_spectrometer, NIR_SC30T))
 
+                End If
+
+                Thread.Sleep(continuouswaitTime)
+
+
+                irradiance_plot_continuous_mode()
+
+                If Me.InvokeRequired Then
+                    Dim d As New deleg_string_input_subroutine1(AddressOf UpdateStatusLabel)
+                    Me.Invoke(d, New Object() {"Reaction time: " & (Now() - t_start).TotalMilliseconds.ToString & " ms"})
+                End If
+
+                getting_current_temperature_zed_graph()
+
+                timing_maintainence(delta_T_time, bool_LED_heating_time)
+
+            End While
+
+            If bgwrk_reference.CancellationPending Then
+                e.Cancel = True
             End If
 
-            Thread.Sleep(continuouswaitTime)
-
-
-            irradiance_plot_continuous_mode()
-
-            If Me.InvokeRequired Then
-                Dim d As New deleg_string_input_subroutine1(AddressOf UpdateStatusLabel)
-                Me.Invoke(d, New Object() {"Reaction time: " & (Now() - t_start).TotalMilliseconds.ToString & " ms"})
+        Finally
+            If bool_timed_temperature_possible Then
+                resume_temperature_thread()
             End If
 
-            getting_current_temperature_zed_graph()
-
-            timing_maintainence(delta_T_time, bool_LED_heating_time)
-
-        End While
-
-        If bgwrk_reference.CancellationPending Then
-            e.Cancel = True
-        End If
-
-        If bool_timed_temperature_possible Then
-            resume_temperature_thread()
-        End If
-
-        ' Reset after the loop so that the trigger and the gate flag do not carry over into the
-        ' next run.
-        continuous_measurement_triggered_by = Continuous_trigger.Off
-        bool_LED_heating_time = False
+            ' Reset after the loop so that the trigger and the gate flag do not carry over into the
+            ' next run.
+            continuous_measurement_triggered_by = Continuous_trigger.Off
+            bool_LED_heating_time = False
+        End Try
 
     End Sub
 

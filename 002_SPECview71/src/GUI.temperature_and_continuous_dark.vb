@@ -318,72 +318,75 @@ Partial Public Class GUI
 
         Call timing_maintainence(GUI.LED_heating_time, bool_LED_heating_time)
 
-        While bool_continuous_mode = True And bool_LED_heating_time = True
+        Try
+            While bool_continuous_mode = True And bool_LED_heating_time = True
 
-            start_time = Now
+                start_time = Now
 
-            If bool_simple_mode Then
-                instance_common_spectrometer.firmware_interface.dark_measurement(instance_common_spectrometer)
-                Call dark_measurement_data_processing(instance_common_spectrometer)
+                If bool_simple_mode Then
+                    instance_common_spectrometer.firmware_interface.dark_measurement(instance_common_spectrometer)
+                    Call dark_measurement_data_processing(instance_common_spectrometer)
 
-            ElseIf bool_extended_mode Then
-                ' Both devices measure at the same time, and Parallel.Invoke returns only after
-                ' both have finished, so processing never starts on a half-finished measurement.
-                Parallel.Invoke(Sub()
-                                    instance_uv_vis_spectrometer.firmware_interface.dark_measurement(instance_uv_vis_spectrometer)
+                ElseIf bool_extended_mode Then
+                    ' Both devices measure at the same time, and Parallel.Invoke returns only after
+                    ' both have finished, so processing never starts on a half-finished measurement.
+                    Parallel.Invoke(Sub()
+                                        instance_uv_vis_spectrometer.firmware_interface.dark_measurement(instance_uv_vis_spectrometer)
 
-                                End Sub,
-                                Sub()
-                                    instance_nir_spectrometer.firmware_interface.dark_measurement(instance_nir_spectrometer)
+                                    End Sub,
+                                    Sub()
+                                        instance_nir_spectrometer.firmware_interface.dark_measurement(instance_nir_spectrometer)
 
-                                End Sub)
+                                    End Sub)
 
 
-                ' Processing of the two devices also runs in parallel and must finish before
-                ' plotting reads the processed buffers.
-                Parallel.Invoke(Sub()
-                                    dark_measurement_data_processing(instance_uv_vis_spectrometer)
+                    ' Processing of the two devices also runs in parallel and must finish before
+                    ' plotting reads the processed buffers.
+                    Parallel.Invoke(Sub()
+                                        dark_measurement_data_processing(instance_uv_vis_spectrometer)
 
-                                End Sub,
-                                Sub()
-                                    dark_measurement_data_processing(instance_nir_spectrometer)
+                                    End Sub,
+                                    Sub()
+                                        dark_measurement_data_processing(instance_nir_spectrometer)
 
-                                End Sub)
+                                    End Sub)
 
+
+                End If
+
+                Thread.Sleep(GUI.continuouswaitTime)
+                dark_plot_continuous_mode()
+                If Me.InvokeRequired = True Then
+                    Dim deleg As New deleg_string_input_subroutine1(AddressOf UpdateStatusLabel)
+                    ' The reaction time includes the continuouswaitTime sleep; with a 100 ms wait it
+                    ' never shows less than 100 ms.
+                    Me.Invoke(deleg, "Reaction time: " & ((Now - start_time).TotalMilliseconds.ToString & " ms"))
+                End If
+
+                ' While continuous mode runs, the temperature is read here instead of by the paused
+                ' temperature thread.
+                getting_current_temperature_zed_graph()
+
+                Call timing_maintainence(GUI.delta_T_time, bool_LED_heating_time)
+
+
+            End While
+
+            ' The loop does not check CancellationPending; it ends when bool_continuous_mode or
+            ' bool_LED_heating_time turns False, and cancellation is only reported afterwards.
+            If bgwrk_dark.CancellationPending Then
+
+                e.Cancel = True
 
             End If
+        Finally
+            ' Resume only after the loop, so the temperature thread never reads while this worker
+            ' is measuring.
+            If bool_timed_temperature_possible = True Then resume_temperature_thread()
+            continuous_measurement_triggered_by = Continuous_trigger.Off
 
-            Thread.Sleep(GUI.continuouswaitTime)
-            dark_plot_continuous_mode()
-            If Me.InvokeRequired = True Then
-                Dim deleg As New deleg_string_input_subroutine1(AddressOf UpdateStatusLabel)
-                ' The reaction time includes the continuouswaitTime sleep; with a 100 ms wait it
-                ' never shows less than 100 ms.
-                Me.Invoke(deleg, "Reaction time: " & ((Now - start_time).TotalMilliseconds.ToString & " ms"))
-            End If
-
-            ' While continuous mode runs, the temperature is read here instead of by the paused
-            ' temperature thread.
-            getting_current_temperature_zed_graph()
-
-            Call timing_maintainence(GUI.delta_T_time, bool_LED_heating_time)
-
-
-        End While
-
-        ' The loop does not check CancellationPending; it ends when bool_continuous_mode or
-        ' bool_LED_heating_time turns False, and cancellation is only reported afterwards.
-        If bgwrk_dark.CancellationPending Then
-
-            e.Cancel = True
-
-        End If
-        ' Resume only after the loop, so the temperature thread never reads while this worker is
-        ' measuring.
-        If bool_timed_temperature_possible = True Then resume_temperature_thread()
-        continuous_measurement_triggered_by = Continuous_trigger.Off
-
-        bool_LED_heating_time = False
+            bool_LED_heating_time = False
+        End Try
 
     End Sub
 
@@ -475,59 +478,62 @@ Partial Public Class GUI
         bool_LED_heating_time = False
         Call timing_maintainence(GUI.LED_heating_time, bool_LED_heating_time)
 
-        While bool_continuous_mode = True And bool_LED_heating_time = True
+        Try
+            While bool_continuous_mode = True And bool_LED_heating_time = True
 
-            start_time = Now
+                start_time = Now
 
-            If bool_simple_mode Then
+                If bool_simple_mode Then
 
-                instance_common_spectrometer.firmware_interface.light_measurement(instance_common_spectrometer)
-                ' Each device is processed with its own SC30T wrapper: the single device with
-                ' ComSC30T, UV-VIS with VIS_SC30T, NIR with NIR_SC30T.
-                Call reference_measurement_data_processing(instance_common_spectrometer, ComSC30T)
-            ElseIf bool_extended_mode Then
-                Parallel.Invoke(Sub()
-                                    instance_uv_vis_spectrometer.firmware_interface.light_measurement(instance_uv_vis_spectrometer)
+                    instance_common_spectrometer.firmware_interface.light_measurement(instance_common_spectrometer)
+                    ' Each device is processed with its own SC30T wrapper: the single device with
+                    ' ComSC30T, UV-VIS with VIS_SC30T, NIR with NIR_SC30T.
+                    Call reference_measurement_data_processing(instance_common_spectrometer, ComSC30T)
+                ElseIf bool_extended_mode Then
+                    Parallel.Invoke(Sub()
+                                        instance_uv_vis_spectrometer.firmware_interface.light_measurement(instance_uv_vis_spectrometer)
 
-                                End Sub,
-                                Sub()
-                                    instance_nir_spectrometer.firmware_interface.light_measurement(instance_nir_spectrometer)
+                                    End Sub,
+                                    Sub()
+                                        instance_nir_spectrometer.firmware_interface.light_measurement(instance_nir_spectrometer)
 
-                                End Sub)
-
-
-                ' Processing of the two devices runs in parallel and must finish before plotting
-                ' reads the results.
-                Parallel.Invoke(Sub()
-                                    reference_measurement_data_processing(instance_uv_vis_spectrometer, VIS_SC30T)
-
-                                End Sub,
-                                Sub()
-                                    reference_measurement_data_processing(instance_nir_spectrometer, NIR_SC30T)
-
-                                End Sub)
+                                    End Sub)
 
 
+                    ' Processing of the two devices runs in parallel and must finish before plotting
+                    ' reads the results.
+                    Parallel.Invoke(Sub()
+                                        reference_measurement_data_processing(instance_uv_vis_spectrometer, VIS_SC30T)
+
+                                    End Sub,
+                                    Sub()
+                                        reference_measurement_data_processing(instance_nir_spectrometer, NIR_SC30T)
+
+                                    End Sub)
+
+
+                End If
+
+                Thread.Sleep(GUI.continuouswaitTime)
+                reference_plot_continuous_mode()
+                If Me.InvokeRequired = True Then
+                    Dim deleg As New deleg_string_input_subroutine1(AddressOf UpdateStatusLabel)
+                    Me.Invoke(deleg, "Reaction time: " & ((Now - start_time).TotalMilliseconds.ToString & " ms"))
+                End If
+                getting_current_temperature_zed_graph()
+                Call timing_maintainence(GUI.delta_T_time, bool_LED_heating_time)
+            End While
+            If bgwrk_reference.CancellationPending Then
+                e.Cancel = True
             End If
+        Finally
+            ' Resume only after the loop, so the temperature thread never reads while this worker
+            ' is measuring.
+            If bool_timed_temperature_possible = True Then resume_temperature_thread()
+            continuous_measurement_triggered_by = Continuous_trigger.Off
 
-            Thread.Sleep(GUI.continuouswaitTime)
-            reference_plot_continuous_mode()
-            If Me.InvokeRequired = True Then
-                Dim deleg As New deleg_string_input_subroutine1(AddressOf UpdateStatusLabel)
-                Me.Invoke(deleg, "Reaction time: " & ((Now - start_time).TotalMilliseconds.ToString & " ms"))
-            End If
-            getting_current_temperature_zed_graph()
-            Call timing_maintainence(GUI.delta_T_time, bool_LED_heating_time)
-        End While
-        If bgwrk_reference.CancellationPending Then
-            e.Cancel = True
-        End If
-        ' Resume only after the loop, so the temperature thread never reads while this worker is
-        ' measuring.
-        If bool_timed_temperature_possible = True Then resume_temperature_thread()
-        continuous_measurement_triggered_by = Continuous_trigger.Off
-
-        bool_LED_heating_time = False
+            bool_LED_heating_time = False
+        End Try
 
     End Sub
 
