@@ -123,9 +123,8 @@ Partial Public Class GUI
         ElseIf bool_extended_mode = True Then
 
             If dividedView = False Then
-                ' For this fit the combined arrays are bound only on a wavelength axis. With the
-                ' pixel axis selected, the Zed_plot_data call below still runs on the plot_data_X
-                ' and plot_data_Y left by the last binding.
+                ' For this fit the combined arrays are bound and drawn only on a wavelength axis.
+                ' With the pixel axis selected, nothing is drawn.
                 If bool_x_axis_in_pixel = False Then
                     If bool_x_axis_in_wavelength = True Then
                         data_binding_wavelength(instance_uv_vis_spectrometer.x_axis_wavelength_buffer, instance_nir_spectrometer.x_axis_wavelength_buffer, instance_uv_vis_spectrometer.reference_output_with_SC30, instance_nir_spectrometer.reference_output_with_SC30)
@@ -135,11 +134,13 @@ Partial Public Class GUI
 
                 ' invoke is needed here since GUI is not in the same thread as spectrometer communication
 
-                If Me.InvokeRequired Then
-                    Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
-                    Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
-                Else
-                    Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                If bool_x_axis_in_pixel = False AndAlso bool_x_axis_in_wavelength = True Then
+                    If Me.InvokeRequired Then
+                        Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
+                        Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
+                    Else
+                        Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                    End If
                 End If
 
             Else
@@ -161,7 +162,7 @@ Partial Public Class GUI
     ''' <summary>
     ''' SC30T has its own x axis, x_axis_wavelengthSC30T_buffer, which is paired only with
     ''' reference_output_with_SC30T. The SC30 routine uses x_axis_wavelength_buffer instead. As with
-    ''' SC30, nothing is drawn on a pixel axis except in the combined view.
+    ''' SC30, nothing is drawn on a pixel axis.
     ''' </summary>
     Private Sub reference_plot_continuous_mode_with_SC30T()
         If bool_simple_mode = True Then
@@ -189,11 +190,13 @@ Partial Public Class GUI
                 End If
 
                 ' invoke is needed here since GUI is not in the same thread as spectrometer communication
-                If Me.InvokeRequired Then
-                    Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
-                    Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
-                Else
-                    Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                If bool_x_axis_in_pixel = False AndAlso bool_x_axis_in_wavelength = True Then
+                    If Me.InvokeRequired Then
+                        Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
+                        Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
+                    Else
+                        Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                    End If
                 End If
 
             Else

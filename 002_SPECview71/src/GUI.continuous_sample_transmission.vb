@@ -236,19 +236,21 @@ Partial Public Class GUI
                 End If
             End If
         ElseIf bool_extended_mode Then
-            ' With the pixel axis the binding is skipped, yet plot_data_X and plot_data_Y are
-            ' still plotted with what they held from the last binding.
+            ' plot_data_X and plot_data_Y are bound and drawn only on a wavelength axis. With the
+            ' pixel axis nothing is drawn.
             If Not dividedView Then
                 If Not bool_x_axis_in_pixel Then
                     If bool_x_axis_in_wavelength Then
                         data_binding_wavelength(instance_uv_vis_spectrometer.x_axis_wavelength_buffer, instance_nir_spectrometer.x_axis_wavelength_buffer, instance_uv_vis_spectrometer.transmission_output_with_SC30, instance_nir_spectrometer.transmission_output_with_SC30)
                     End If
                 End If
-                If Me.InvokeRequired Then
-                    Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
-                    Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
-                Else
-                    Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                If Not bool_x_axis_in_pixel AndAlso bool_x_axis_in_wavelength Then
+                    If Me.InvokeRequired Then
+                        Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
+                        Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
+                    Else
+                        Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                    End If
                 End If
             Else
                 If Not bool_x_axis_in_pixel Then
@@ -296,11 +298,13 @@ Partial Public Class GUI
                         data_binding_wavelength(instance_uv_vis_spectrometer.x_axis_wavelengthSC30T_buffer, instance_nir_spectrometer.x_axis_wavelengthSC30T_buffer, instance_uv_vis_spectrometer.transmission_output_with_SC30T, instance_nir_spectrometer.transmission_output_with_SC30T)
                     End If
                 End If
-                If Me.InvokeRequired Then
-                    Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
-                    Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
-                Else
-                    Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                If Not bool_x_axis_in_pixel AndAlso bool_x_axis_in_wavelength Then
+                    If Me.InvokeRequired Then
+                        Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
+                        Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
+                    Else
+                        Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                    End If
                 End If
             Else
                 ' Unlike the other fits, divided view here hands both curves and the whole
