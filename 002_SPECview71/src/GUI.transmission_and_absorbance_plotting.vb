@@ -104,12 +104,10 @@ Partial Public Class GUI
     Private Sub transmission_measurement_plotting_with_spline(ByRef series_name As String())
         If bool_simple_mode = True Then
 
-            ' Simple mode pairs the spline output with the filtered pixel and wavelength buffers.
+            ' Both modes pair the spline output with the filtered pixel and wavelength buffers.
             SimplePlot(series_name, instance_common_spectrometer.x_axis_pixel_buffer_filtered, instance_common_spectrometer.transmission_output_with_spline, instance_common_spectrometer.x_axis_wavelength_buffer_filtered, instance_common_spectrometer.transmission_output_with_spline, hasPix:=True)
         ElseIf bool_extended_mode = True Then
-            ' In extended mode the pixel axes are the unfiltered buffers, while the wavelength
-            ' axes are the filtered ones.
-            ExtendedViewPlotVISNIR(series_name, instance_uv_vis_spectrometer.x_axis_pixel_buffer, instance_uv_vis_spectrometer.transmission_output_with_spline, instance_nir_spectrometer.x_axis_pixel_buffer, instance_nir_spectrometer.transmission_output_with_spline, instance_uv_vis_spectrometer.x_axis_wavelength_buffer_filtered, instance_uv_vis_spectrometer.transmission_output_with_spline, instance_nir_spectrometer.x_axis_wavelength_buffer_filtered, instance_nir_spectrometer.transmission_output_with_spline, hasPix:=True)
+            ExtendedViewPlotVISNIR(series_name, instance_uv_vis_spectrometer.x_axis_pixel_buffer_filtered, instance_uv_vis_spectrometer.transmission_output_with_spline, instance_nir_spectrometer.x_axis_pixel_buffer_filtered, instance_nir_spectrometer.transmission_output_with_spline, instance_uv_vis_spectrometer.x_axis_wavelength_buffer_filtered, instance_uv_vis_spectrometer.transmission_output_with_spline, instance_nir_spectrometer.x_axis_wavelength_buffer_filtered, instance_nir_spectrometer.transmission_output_with_spline, hasPix:=True)
         End If
     End Sub
 
