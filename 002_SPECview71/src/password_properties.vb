@@ -2,7 +2,6 @@ Public Class password_properties
     Private super_login_password As String = "LIGA-KIT"
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
-        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         check_password()
     End Sub
 
@@ -13,7 +12,7 @@ Public Class password_properties
 
     ''' <summary>
     ''' The same super-user check as password_box. Only the right password opens the properties
-    ''' for editing; after a wrong one the prompt closes too, since OK has set DialogResult.
+    ''' for editing and closes the prompt with OK; after a wrong one the prompt stays open.
     ''' </summary>
     Private Sub check_password()
 
@@ -23,6 +22,7 @@ Public Class password_properties
             ' Hidden first, so only the properties dialog is on screen while it is open.
             Me.Hide()
             show_editable_properties()
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Close()
         Else
             MsgBox("Invalid password", MsgBoxStyle.Information, "Super-user")
