@@ -193,6 +193,7 @@ Public Class BIM
         device.hardware_interface.wait_for_data(len_adc_on_or_off, device.hardware_interface.data_rate)
         temp = device.hardware_interface.receive_data
         temp = Process_output_string(temp, "Get ADC sleep")
+        If temp Is Nothing Then Return "Off"
 
         ' "1" reads as On; every other reply reads as Off.
         If temp.Contains("1") Then
@@ -830,7 +831,7 @@ Public Class BIM
         temp_by = device.hardware_interface.receive_data_bytes
 
         If temp_by.Length >= 1 Then
-            If temp_by(0).ToString.Contains("6") Then
+            If temp_by(0) = 6 Then
                 Return True
             Else
                 Return False
@@ -912,9 +913,10 @@ Public Class BIM
         start_expected_data = 0
 
         ' Samples are 16-bit little-endian, low byte first, starting at byte 2, so bytes 0 and 1
-        ' are skipped. With 256 pixels, 516 bytes are expected and kk runs 3, 5 ... 515, giving
-        ' 257 values; the last is the extra value counted in calculate_expected_measurement_data.
-        For kk = 3 To temp_by.Length - 1 Step 2
+        ' are skipped. With 256 pixels, 516 bytes are expected and kk runs 3, 5 ... 513, giving
+        ' 256 values; the last two bytes, the extra value counted in
+        ' calculate_expected_measurement_data, are left out.
+        For kk = 3 To temp_by.Length - 3 Step 2
             ' ReDim Preserve sizes the array to the number of pairs actually read, so its final
             ' length follows the reply, not _pixel_per_line. A short reply gives a shorter array.
             ReDim Preserve device.light_output_from_spectrometer(start_expected_data)
@@ -956,7 +958,7 @@ Public Class BIM
 
         start_expected_data = 0
 
-        For kk = 3 To temp_by.Length - 1 Step 2
+        For kk = 3 To temp_by.Length - 3 Step 2
             ReDim Preserve device.dark_output_from_spectrometer(start_expected_data)
             device.dark_output_from_spectrometer(start_expected_data) = temp_by((kk - 1)) + (temp_by(kk) * 256)
             start_expected_data += 1
@@ -979,7 +981,7 @@ Public Class BIM
         Dim check_sum As UShort = 0
 
         For i = 0 To command_as_byte.Length - 1
-            check_sum += command_as_byte(i)
+            check_sum = CUShort((CInt(check_sum) + command_as_byte(i)) And &HFFFF)
         Next
 
         ' BitConverter.GetBytes gives the low byte first on little-endian Windows, the order the
@@ -1003,7 +1005,7 @@ Public Class BIM
         temp_by = device.hardware_interface.receive_data_bytes
 
         If temp_by.Length >= 1 Then
-            If temp_by(0).ToString.Contains("6") Then
+            If temp_by(0) = 6 Then
                 Return True
             Else
                 Return False
@@ -1116,8 +1118,8 @@ Public Class BIM
         Dim SpectrometerType As String = ""
         SpectrometerType = comment_data.Substring(comment_data.IndexOf("SpectrometerType:") + 17, 1)
 
-        ' -1 marks an entry without a usable pixel number. The array is resized below to the
-        ' number of split items.
+        ' -1 marks an entry without a usable pixel number. The array grows below when there are
+        ' more than five split items.
         Dim default_pixel_number() As Integer = {-1, -1, -1, -1, -1}
         If comment_data.Contains("NIR") Then
             ' Takes 30 characters after "DEFPIXEL:" and splits on ';'. The default line yields "0"
@@ -1125,7 +1127,7 @@ Public Class BIM
             ' only the first five are used.
             Dim temp_val() As String = comment_data.Substring(comment_data.IndexOf("DEFPIXEL:") + 9, 30).Split(";")
             For i = 0 To temp_val.Length - 1
-                ReDim Preserve default_pixel_number(i)
+                If i > 4 Then ReDim Preserve default_pixel_number(i)
                 ' Non-numeric entries become -1.
                 If Int32.TryParse(temp_val(i), default_pixel_number(i)) = False Then
                     default_pixel_number(i) = -1
