@@ -1213,7 +1213,7 @@ Public Class SDCM3
         ReDim temp_by(-1)
         temp_by = device.hardware_interface.receive_data_bytes()
         If temp_by.Length >= 1 Then
-            If temp_by(0).ToString.Contains("6") Then
+            If temp_by(0) = 6 Then
                 Return True
             End If
         End If
@@ -1236,7 +1236,7 @@ Public Class SDCM3
         ReDim temp_by(-1)
         temp_by = device.hardware_interface.receive_data_bytes()
         If temp_by.Length >= 1 Then
-            If temp_by(0).ToString.Contains("6") Then
+            If temp_by(0) = 6 Then
                 Return True
             End If
         End If
@@ -1250,7 +1250,7 @@ Public Class SDCM3
         ReDim temp_by(-1)
         temp_by = device.hardware_interface.receive_data_bytes()
         If temp_by.Length >= 1 Then
-            If temp_by(0).ToString.Contains("6") Then
+            If temp_by(0) = 6 Then
                 Return True
             End If
         End If
@@ -1357,7 +1357,7 @@ Public Class SDCM3
         ReDim temp_by(-1)
         temp_by = device.hardware_interface.receive_data_bytes()
         If temp_by.Length >= 1 Then
-            If temp_by(0).ToString.Contains("6") Then
+            If temp_by(0) = 6 Then
                 Return True
             End If
         End If

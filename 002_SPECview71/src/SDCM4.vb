@@ -1327,7 +1327,7 @@ Public Class SDCM4
         temp_by = device.hardware_interface.receive_data_bytes
 
         If temp_by.Length >= 1 Then
-            If temp_by(0).ToString.Contains("6") Then
+            If temp_by(0) = 6 Then
                 Return True
             End If
 
@@ -1358,7 +1358,7 @@ Public Class SDCM4
         temp_by = device.hardware_interface.receive_data_bytes
 
         If temp_by.Length >= 1 Then
-            If temp_by(0).ToString.Contains("6") Then
+            If temp_by(0) = 6 Then
                 Return True
             End If
 
@@ -1382,7 +1382,7 @@ Public Class SDCM4
         temp_by = device.hardware_interface.receive_data_bytes
 
         If temp_by.Length >= 1 Then
-            If temp_by(0).ToString.Contains("6") Then
+            If temp_by(0) = 6 Then
                 Return True
             End If
 
@@ -1618,7 +1618,7 @@ Public Class SDCM4
         temp_by = device.hardware_interface.receive_data_bytes
 
         If temp_by.Length >= 1 Then
-            If temp_by(0).ToString.Contains("6") Then
+            If temp_by(0) = 6 Then
                 Return True
             End If
 
