@@ -72,6 +72,9 @@ Public Class MeasurementTests
                                              Assert.Equal("High", Ui.Run(Function() dev.firmware_interface.get_imagesensor_gain(dev)))
                                              Assert.Equal("2.5", Ui.Run(Function() dev.firmware_interface.get_adc_gain(dev)).Trim())
                                              Assert.False(Ui.Run(Function() Ui.MainForm.tbar_reference.Enabled))
+                                             ' a decimal comma is read as the decimal point (the time is kept in whole ms)
+                                             Ui.Run(Sub() Ui.MainForm.tb_integration_time.Text = "20,4")
+                                             Assert.Equal(20.0, CDbl(instance_common_spectrometer.integration_time))
                                          End Sub)
     End Sub
 
@@ -170,6 +173,9 @@ Public Class MeasurementTests
             Assert.Equal("40", Ui.Run(Function() Ui.MainForm.tb_integration_time_nir.Text))
             Click(Ui.MainForm.tbar_dark)
             Assert.InRange(instance_nir_spectrometer.dark_output_from_spectrometer.Average(), 815.0, 825.0)
+            ' one value a pixel: the two bytes after the pixels are not a pixel
+            Assert.Equal(256, instance_uv_vis_spectrometer.dark_output_from_spectrometer.Length)
+            Assert.Equal(256, instance_nir_spectrometer.dark_output_from_spectrometer.Length)
             Click(Ui.MainForm.tbar_reference)
             ' (a sample here may raise its message boxes on the pool threads of Parallel.Invoke while the
             ' UI thread waits for them; under Mono the harness cannot answer those)
@@ -258,21 +264,25 @@ Public Class MeasurementTests
         gp._image_sensor_pda_gain = ""
         dev.general_properties = gp
         Dim darks = {New Double() {10, 20, 30, 40}, New Double() {12, 22, 33, 44}, New Double() {14, 24, 36, 48}}
-        For Each snr In {False, True}
-            bool_x_axis_in_pixel = True : bool_x_axis_in_wavelength = False
-            Noise.statistic_loop_count = 3
-            dev.dark_output_from_spectrometer = darks(0)
-            Noise.initialize_noise_variables(dev)
-            Dim i = 0
-            For Each d In darks
-                dev.dark_output_from_spectrometer = d
-                Noise.measure_statistics_simple_and_extended_mode(dev, i, snr)
+        ' on the wavelength axis the restructured darks (here the same values) give the same figures
+        For Each wavelength In {True, False}
+            For Each snr In {False, True}
+                bool_x_axis_in_pixel = Not wavelength : bool_x_axis_in_wavelength = wavelength
+                Noise.statistic_loop_count = 3
+                dev.dark_output_from_spectrometer = darks(0)
+                Noise.initialize_noise_variables(dev)
+                Dim i = 0
+                For Each d In darks
+                    dev.dark_output_from_spectrometer = d
+                    dev.dark_output_from_spectrometer_restructured = d
+                    Noise.measure_statistics_simple_and_extended_mode(dev, i, snr)
+                Next
             Next
+            Assert.Equal({2.0, 2.0, 3.0, 4.0}, Noise.st_dev)
+            Assert.Equal(Math.Sqrt((4 + 4 + 9 + 16) / 4.0), Noise.rms, 4)
+            Assert.Equal(Math.Sqrt((100 + 121 + 144) / 3.0), Noise.ripple_mean, 4)   ' neighbour steps 10, 11, 12
+            Assert.Equal({6.0, 11.0, 11.0, 11.0}, Noise.snr_buffer.Select(Function(v) Math.Round(v, 4)))
+            Assert.Equal(Math.Sqrt((36 + 121 * 3) / 4.0), Noise.snr_rms, 4)
         Next
-        Assert.Equal({2.0, 2.0, 3.0, 4.0}, Noise.st_dev)
-        Assert.Equal(Math.Sqrt((4 + 4 + 9 + 16) / 4.0), Noise.rms, 4)
-        Assert.Equal(Math.Sqrt((100 + 121 + 144) / 3.0), Noise.ripple_mean, 4)   ' neighbour steps 10, 11, 12
-        Assert.Equal({6.0, 11.0, 11.0, 11.0}, Noise.snr_buffer.Select(Function(v) Math.Round(v, 4)))
-        Assert.Equal(Math.Sqrt((36 + 121 * 3) / 4.0), Noise.snr_rms, 4)
     End Sub
 End Class
