@@ -25,14 +25,14 @@ Partial Public Class GUI
 
                 ' Maximum is passed before minimum, in the argument order
                 ' ZED_X_axis_title_and_label expects.
-                ZED_X_axis_title_and_label(Convert.ToDouble(instance_common_spectrometer.format_converted_comment_line_properties.maxmum_wavlength), Convert.ToDouble(instance_common_spectrometer.format_converted_comment_line_properties.minimum_wavlength), instance_common_spectrometer.general_properties._pixel_per_line, 0)
+                ZED_X_axis_title_and_label(instance_common_spectrometer.format_converted_comment_line_properties.maxmum_wavlength, instance_common_spectrometer.format_converted_comment_line_properties.minimum_wavlength, instance_common_spectrometer.general_properties._pixel_per_line, 0)
             ElseIf bool_extended_mode = True Then
 
 
                 ' Extended mode spans both spectrometers: the UV-VIS minimum and the NIR maximum
                 ' bound the axis, and the point count is one less than the two pixel counts added,
                 ' e.g. 1024 + 512 - 1 = 1535.
-                ZED_X_axis_title_and_label(Convert.ToDouble(instance_nir_spectrometer.format_converted_comment_line_properties.maxmum_wavlength), Convert.ToDouble(instance_uv_vis_spectrometer.format_converted_comment_line_properties.minimum_wavlength), instance_uv_vis_spectrometer.general_properties._pixel_per_line + instance_nir_spectrometer.general_properties._pixel_per_line - 1, 0)
+                ZED_X_axis_title_and_label(instance_nir_spectrometer.format_converted_comment_line_properties.maxmum_wavlength, instance_uv_vis_spectrometer.format_converted_comment_line_properties.minimum_wavlength, instance_uv_vis_spectrometer.general_properties._pixel_per_line + instance_nir_spectrometer.general_properties._pixel_per_line - 1, 0)
             End If
 
             ' Only the continuous path asks the user; a single measurement takes the mode from the
@@ -105,9 +105,9 @@ Partial Public Class GUI
             continuous_measurement_triggered_by = Continuous_trigger.Irradiance
 
             If bool_simple_mode = True Then
-                ZED_X_axis_title_and_label(Convert.ToDouble(instance_common_spectrometer.format_converted_comment_line_properties.maxmum_wavlength), Convert.ToDouble(instance_common_spectrometer.format_converted_comment_line_properties.minimum_wavlength), instance_common_spectrometer.general_properties._pixel_per_line, 0)
+                ZED_X_axis_title_and_label(instance_common_spectrometer.format_converted_comment_line_properties.maxmum_wavlength, instance_common_spectrometer.format_converted_comment_line_properties.minimum_wavlength, instance_common_spectrometer.general_properties._pixel_per_line, 0)
             ElseIf bool_extended_mode = True Then
-                ZED_X_axis_title_and_label(Convert.ToDouble(instance_nir_spectrometer.format_converted_comment_line_properties.maxmum_wavlength), Convert.ToDouble(instance_uv_vis_spectrometer.format_converted_comment_line_properties.minimum_wavlength), instance_uv_vis_spectrometer.general_properties._pixel_per_line + instance_nir_spectrometer.general_properties._pixel_per_line - 1, 0)
+                ZED_X_axis_title_and_label(instance_nir_spectrometer.format_converted_comment_line_properties.maxmum_wavlength, instance_uv_vis_spectrometer.format_converted_comment_line_properties.minimum_wavlength, instance_uv_vis_spectrometer.general_properties._pixel_per_line + instance_nir_spectrometer.general_properties._pixel_per_line - 1, 0)
             End If
             ' The irradiance Y axis is set here only for continuous runs; the single path goes
             ' straight to the measurement.
