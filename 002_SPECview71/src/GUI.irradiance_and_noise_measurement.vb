@@ -219,16 +219,16 @@ Partial Public Class GUI
     Private Sub irradiance_measurement_data_processing(ByRef spectrometer_instance As spectrometer_communication, ByRef mySC30TWrap As SC30TWrapper)
 
         ' The digital gain factor is 5 for high and 1 for low.
-        Dim temp_variable_gain6 As Double = 0
-        Dim temp_variable_gain7 As Double = 0
+        Dim digital_gain_factor As Double = 0
+        Dim analog_gain_factor As Double = 0
 
         If spectrometer_instance.high_digital_gain = True Then
-            temp_variable_gain6 = 5
+            digital_gain_factor = 5
         ElseIf spectrometer_instance.low_digital_gain = True Then
-            temp_variable_gain6 = 1
+            digital_gain_factor = 1
         End If
 
-        temp_variable_gain7 = Convert.ToDouble(spectrometer_instance.analog_gain)
+        analog_gain_factor = Convert.ToDouble(spectrometer_instance.analog_gain)
 
         ' Positive determination of irradiance
         For i = 0 To spectrometer_instance.dark_output_from_spectrometer.Length - 1
@@ -255,7 +255,7 @@ Partial Public Class GUI
         For j = 0 To spectrometer_instance.irradiance_output_from_spectrometer.Length - 1
             ' Divides by digital times analog gain. Example: high digital gain (5) with analog
             ' gain 2 divides 1000 counts down to 100.
-            spectrometer_instance.irradiance_output_from_spectrometer(j) = spectrometer_instance.irradiance_output_from_spectrometer(j) / (temp_variable_gain6 * temp_variable_gain7)
+            spectrometer_instance.irradiance_output_from_spectrometer(j) = spectrometer_instance.irradiance_output_from_spectrometer(j) / (digital_gain_factor * analog_gain_factor)
         Next
 
 
