@@ -128,19 +128,15 @@ Partial Public Class GUI
                 If bool_x_axis_in_pixel = False Then
                     If bool_x_axis_in_wavelength = True Then
                         data_binding_wavelength(instance_uv_vis_spectrometer.x_axis_wavelength_buffer, instance_nir_spectrometer.x_axis_wavelength_buffer, instance_uv_vis_spectrometer.reference_output_with_SC30, instance_nir_spectrometer.reference_output_with_SC30)
+                        ' invoke is needed here since GUI is not in the same thread as spectrometer communication
+                        If Me.InvokeRequired Then
+                            Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
+                            Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
+                        Else
+                            Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                        End If
                     End If
 
-                End If
-
-                ' invoke is needed here since GUI is not in the same thread as spectrometer communication
-
-                If bool_x_axis_in_pixel = False AndAlso bool_x_axis_in_wavelength = True Then
-                    If Me.InvokeRequired Then
-                        Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
-                        Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
-                    Else
-                        Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
-                    End If
                 End If
 
             Else
@@ -186,16 +182,13 @@ Partial Public Class GUI
                 If bool_x_axis_in_pixel = False Then
                     If bool_x_axis_in_wavelength = True Then
                         data_binding_wavelength(instance_uv_vis_spectrometer.x_axis_wavelengthSC30T_buffer, instance_nir_spectrometer.x_axis_wavelengthSC30T_buffer, instance_uv_vis_spectrometer.reference_output_with_SC30T, instance_nir_spectrometer.reference_output_with_SC30T)
-                    End If
-                End If
-
-                ' invoke is needed here since GUI is not in the same thread as spectrometer communication
-                If bool_x_axis_in_pixel = False AndAlso bool_x_axis_in_wavelength = True Then
-                    If Me.InvokeRequired Then
-                        Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
-                        Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
-                    Else
-                        Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                        ' invoke is needed here since GUI is not in the same thread as spectrometer communication
+                        If Me.InvokeRequired Then
+                            Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
+                            Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
+                        Else
+                            Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                        End If
                     End If
                 End If
 

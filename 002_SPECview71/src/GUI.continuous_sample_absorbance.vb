@@ -300,17 +300,14 @@ Partial Public Class GUI
 
                         data_binding_wavelength(instance_uv_vis_spectrometer.x_axis_wavelength_buffer, instance_nir_spectrometer.x_axis_wavelength_buffer, instance_uv_vis_spectrometer.absorbance_output_with_SC30, instance_nir_spectrometer.absorbance_output_with_SC30)
 
-                    End If
-                End If
-
-                ' This call draws plot_data_X and plot_data_Y, so it runs only in the wavelength
-                ' case, after the binding above refreshes them.
-                If bool_x_axis_in_pixel = False AndAlso bool_x_axis_in_wavelength = True Then
-                    If Me.InvokeRequired = True Then
-                        Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
-                        Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
-                    Else
-                        Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                        ' This call draws plot_data_X and plot_data_Y, which the binding above
+                        ' refreshes.
+                        If Me.InvokeRequired = True Then
+                            Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
+                            Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
+                        Else
+                            Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                        End If
                     End If
                 End If
 
@@ -370,15 +367,12 @@ Partial Public Class GUI
 
                         data_binding_wavelength(instance_uv_vis_spectrometer.x_axis_wavelengthSC30T_buffer, instance_nir_spectrometer.x_axis_wavelengthSC30T_buffer, instance_uv_vis_spectrometer.absorbance_output_with_SC30T, instance_nir_spectrometer.absorbance_output_with_SC30T)
 
-                    End If
-                End If
-
-                If bool_x_axis_in_pixel = False AndAlso bool_x_axis_in_wavelength = True Then
-                    If Me.InvokeRequired = True Then
-                        Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
-                        Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
-                    Else
-                        Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                        If Me.InvokeRequired = True Then
+                            Dim d As New deleg_zed_plot_data(AddressOf Zed_graph_module.Zed_plot_data)
+                            Me.Invoke(d, New Object() {plot_data_X, plot_data_Y, current_data_series(0)})
+                        Else
+                            Zed_graph_module.Zed_plot_data(plot_data_X, plot_data_Y, current_data_series(0))
+                        End If
                     End If
                 End If
 
