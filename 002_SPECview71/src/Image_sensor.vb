@@ -198,15 +198,15 @@ Public Class Image_sensor
     Private Sub flash_pixel_binning()
 
         ' Simple mode writes only the value from the first tab; extended mode writes each device
-        ' whose electronics report SDCM3.
+        ' whose tab renew_tab_pages added.
         If GUI.bool_simple_mode Then
             GUI.instance_common_spectrometer.firmware_interface.set_pixel_binning(get_user_set_pixel_binning, GUI.instance_common_spectrometer)
 
         ElseIf GUI.bool_extended_mode Then
-            If GUI.instance_uv_vis_spectrometer.general_properties._electronic_type_and_version.Contains("SDCM3") Then
+            If tab_sensor_settings.TabPages.Contains(GUI.Image_sensor_tab_uv_vis) Then
                 GUI.instance_uv_vis_spectrometer.firmware_interface.set_pixel_binning(CStr(cmb_pixel_binning_uv_vis.SelectedItem), GUI.instance_uv_vis_spectrometer)
             End If
-            If GUI.instance_nir_spectrometer.general_properties._electronic_type_and_version.Contains("SDCM3") Then
+            If tab_sensor_settings.TabPages.Contains(GUI.Image_sensor_tab_nir) Then
                 GUI.instance_nir_spectrometer.firmware_interface.set_pixel_binning(CStr(cmb_pixel_binning_nir.SelectedItem), GUI.instance_nir_spectrometer)
             End If
         End If
@@ -218,10 +218,10 @@ Public Class Image_sensor
             GUI.instance_common_spectrometer.firmware_interface.set_oversampling(get_user_set_oversampling, GUI.instance_common_spectrometer)
 
         ElseIf GUI.bool_extended_mode Then
-            If GUI.instance_uv_vis_spectrometer.general_properties._electronic_type_and_version.Contains("SDCM3") Then
+            If tab_sensor_settings.TabPages.Contains(GUI.Image_sensor_tab_uv_vis) Then
                 GUI.instance_uv_vis_spectrometer.firmware_interface.set_oversampling(CStr(cmb_oversampling_uv_vis.SelectedItem), GUI.instance_uv_vis_spectrometer)
             End If
-            If GUI.instance_nir_spectrometer.general_properties._electronic_type_and_version.Contains("SDCM3") Then
+            If tab_sensor_settings.TabPages.Contains(GUI.Image_sensor_tab_nir) Then
                 GUI.instance_nir_spectrometer.firmware_interface.set_oversampling(CStr(cmb_oversampling_nir.SelectedItem), GUI.instance_nir_spectrometer)
             End If
         End If
