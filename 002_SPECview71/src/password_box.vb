@@ -1,5 +1,6 @@
 Public Class password_box
-    Private super_login_password As String = "LIGA-KIT"
+    ' The super-user password is the appSettings value "super_login_password" in App.config.
+    Private super_login_password As String = Configuration.ConfigurationManager.AppSettings("super_login_password")
     ''' <summary>
     ''' Shared so callers can read the result after this dialog closes; it stays True until the next
     ''' load or a wrong entry.

@@ -1,5 +1,6 @@
 Public Class password_properties
-    Private super_login_password As String = "LIGA-KIT"
+    ' The super-user password is the appSettings value "super_login_password" in App.config.
+    Private super_login_password As String = Configuration.ConfigurationManager.AppSettings("super_login_password")
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         check_password()
