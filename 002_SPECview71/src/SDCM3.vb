@@ -322,6 +322,9 @@ Public Class SDCM3
                 temp = device.hardware_interface.receive_data()
                 'remove the file header infomration from the comment line received
                 remove_file_header(temp)
+            Else
+                ' No comment file: the catalogue reply is dropped so the default line below is used.
+                temp = ""
             End If
 
         Else

@@ -467,6 +467,9 @@ Public Class SDCM4
                 device.hardware_interface.wait_for_data(1024, device.hardware_interface.data_rate)
                 temp = device.hardware_interface.receive_data()
                 remove_file_header(temp)
+            Else
+                ' No comment file: the catalogue reply is dropped so the default line below is used.
+                temp = ""
             End If
 
         Else

@@ -69,4 +69,19 @@ Public Class ConnectTests
             Devices.StopAll()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub DeviceWithoutACommentFileGetsTheDefaultOfItsSerialNumber()
+        ' a NIR SDCM4 whose catalogue lists an SC30 block but no comment file, and no local copy of one
+        IO.File.Delete(IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "SPECview", "24123456_comment.txt"))
+        Devices.Start("sdcm4", "24123456", 90, {"comment=", "sc30_0=0;"})
+        Try
+            Devices.Connect()
+            Assert.DoesNotContain(Ui.Shown, Function(s) s.Contains("Memory collapsed"))
+            Assert.Equal(1100, instance_common_spectrometer.format_converted_comment_line_properties.minimum_wavlength)
+            Devices.Disconnect()
+        Finally
+            Devices.StopAll()
+        End Try
+    End Sub
 End Class

@@ -11,8 +11,9 @@ Public Module Devices
         Return IO.Path.GetFullPath(IO.Path.Combine(IO.Path.GetDirectoryName(here), "..", ".."))
     End Function
 
-    Public Sub Start(ByVal electronics As String, ByVal serial As String, ByVal n As Integer)
+    Public Sub Start(ByVal electronics As String, ByVal serial As String, ByVal n As Integer, Optional ByVal state As String() = Nothing)
         IO.File.Delete("/tmp/spectrometer" & n & ".state")
+        If state IsNot Nothing Then IO.File.WriteAllLines("/tmp/spectrometer" & n & ".state", state)
         Script("start " & electronics & " " & serial & " " & n)
     End Sub
 

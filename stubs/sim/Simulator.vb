@@ -157,7 +157,8 @@ Module Simulator
         If q = "C" AndAlso Not sdcm Then Return text(state("comment"))
         If q.StartsWith("*meas:dark ") OrElse q.StartsWith("*meas:light ") Then Return measure(q)
         If q = "*meas:tempe" Then Return text(temperature() & " C")
-        If q = "*mmem:cat?" Then Return text(String.Join(" ", state.Keys.Where(Function(k) k = "comment" OrElse k.StartsWith("sc30_"))))
+        ' An empty comment stands for a device without a comment file: the catalogue leaves it out.
+        If q = "*mmem:cat?" Then Return text(String.Join(" ", state.Keys.Where(Function(k) (k = "comment" AndAlso state(k) <> "") OrElse k.StartsWith("sc30_"))))
         If q.StartsWith("*mmem:data? ") Then
             Dim name = q.Substring(12).Trim
             Dim block = If(name = "comment", state("comment"), sc30_block(CInt(name.Substring(5)), 4096))
