@@ -34,6 +34,9 @@ Public Class SavitzkyGolay
         Me.DialogResult = MsgBox("Transmit ckecked settings?", MsgBoxStyle.Question, "SPECview 7")
         If checkParam() = True Then
             Me.Close()
+        Else
+            ' A failed check keeps the dialog open for a corrected entry.
+            Me.DialogResult = Windows.Forms.DialogResult.None
         End If
     End Sub
 
