@@ -531,8 +531,8 @@ Module special_function
         sc30_corrected_spectrum(arr_index - 2) = (sc30_corrected_spectrum(arr_index - 6) / spectrum_y(arr_index - 6)) * spectrum_y(arr_index - 2)
         sc30_corrected_spectrum(arr_index - 1) = (sc30_corrected_spectrum(arr_index - 5) / spectrum_y(arr_index - 5)) * spectrum_y(arr_index - 1)
         sc30_corrected_spectrum(arr_index) = (sc30_corrected_spectrum(arr_index - 4) / spectrum_y(arr_index - 4)) * spectrum_y(arr_index)
-        For i = arr_index To UBound(spectrum_y)
-            sc30_corrected_spectrum(arr_index) = 0
+        For i = arr_index + 1 To UBound(spectrum_y)
+            sc30_corrected_spectrum(i) = 0
         Next
     End Sub
     Private Sub interpolate_width_two(ByVal spectrum_y() As Double, ByVal spectrum_y_sampled() As Double, ByRef sc30_corrected_spectrum() As Double, ByVal sum_peak_buffer() As Double, ByVal count As Integer)
@@ -557,7 +557,7 @@ Module special_function
         sc30_corrected_spectrum(arr_index - 2) = sum_peak_buffer(i - 1)
         sc30_corrected_spectrum(arr_index - 1) = new_val3 * spectrum_y(arr_index - 1)
         For i = arr_index To UBound(spectrum_y)
-            sc30_corrected_spectrum(arr_index) = 0
+            sc30_corrected_spectrum(i) = 0
         Next
     End Sub
 
@@ -722,6 +722,8 @@ Module special_function
     ''' <remarks></remarks>
     Friend Function sc30T_calcAlpha2(ByRef mySC30TWrap As SC30TWrapper, ByRef spectrometer_instance As spectrometer_communication, ByVal min_alpha2 As Single, ByVal max_alpha2 As Single, ByVal stepsize As Single, ByVal SampleCompSpectrumX() As Single, ByVal SampleCompSpectrumY() As Single, ByVal decisiontyp As Integer) As Single
         Dim inputSpectrumY() As Single = getSampleOutput(spectrometer_instance, False)
+        ' Without a sample, 0 is returned as sc30T_calculationAlpha2 does when no sample was measured.
+        If inputSpectrumY Is Nothing Then Return 0
         Dim alpha2 As Single = mySC30TWrap.sc30T_calculationAlpha2(spectrometer_instance, min_alpha2, max_alpha2, stepsize, inputSpectrumY, SampleCompSpectrumX, SampleCompSpectrumY, decisiontyp)
         Return alpha2
     End Function
@@ -744,7 +746,10 @@ Module special_function
         Else
             If withSC30T Then SpectrumY = MSMInstance.transmission_output_with_SC30T Else SpectrumY = MSMInstance.transmission_output_from_spectrometer_restructured
         End If
-        If SpectrumY Is Nothing Then MsgBox("No Sample Spectrum from MSM available, please measure sample (without Sc30T) before in wavelength! - MSM_Input Spectrum", MsgBoxStyle.Critical, "SPECview 7")
+        If SpectrumY Is Nothing Then
+            MsgBox("No Sample Spectrum from MSM available, please measure sample (without Sc30T) before in wavelength! - MSM_Input Spectrum", MsgBoxStyle.Critical, "SPECview 7")
+            Return Nothing
+        End If
         Dim SpectrumYsingle As Single()
         ' Each value passes through its string form in the current culture and ends in Single
         ' precision.
@@ -1056,10 +1061,10 @@ Module special_function
             ' its value near the window centre is kept. The output has Count - windowSize points.
             coefficients = Fit.Polynomial(spectrumX.GetRange(i, windowSize).ToArray, spectrumY.GetRange(i, windowSize).ToArray, polynomialOrder)
             'set this value in the original Y data
-            output_Y(i) = Polynomial.Evaluate(spectrumX(i + windowSize / 2), coefficients)
+            output_Y(i) = Polynomial.Evaluate(spectrumX(i + windowSize \ 2), coefficients)
         Next
-        'Savitzky-Golay returns one X value less than the number of Y-points given since the polynomial approximation for the edge is different for the even and uneven windows.
-        Dim x_interval As Integer = windowSize / 2 - 1
+        ' output_X(i) is the x at which output_Y(i) was evaluated; with an even window the last one stays 0.
+        Dim x_interval As Integer = windowSize \ 2
         For i As Integer = x_interval To spectrumX.Count - x_interval - 2
             output_X(i - x_interval) = spectrumX(i)
         Next
