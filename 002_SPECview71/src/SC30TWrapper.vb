@@ -104,16 +104,19 @@ Friend Class SC30TWrapper
         SafeNativeMethods.getXWaveToA_(A_startWave, A_endWave, msmStartWave, msmEndWave, AMatrixSizePre, XwaveAOutAlloc, calcAMatrixSize)
 
         'Read A matrix and its wavelength axis
-        Dim retFlag As Integer = SafeNativeMethods.ReadInputFile(Filename, delimiter, A_startWave, A_endWave, doNormA, msmStartWave, msmEndWave, AMatrixOutAlloc, XwaveAOutAlloc, DS_Length)
+        Dim read_size As Integer
+        Dim retFlag As Integer = SafeNativeMethods.ReadInputFile(Filename, delimiter, A_startWave, A_endWave, doNormA, msmStartWave, msmEndWave, AMatrixOutAlloc, XwaveAOutAlloc, read_size)
 
-        ' A size mismatch only gives a notice. Success is decided by retFlag alone.
-        If calcAMatrixSize <> DS_Length Then
-            MsgBox("? Size of A-Matrix in SC30T:" + calcAMatrixSize.ToString + "->" + DS_Length.ToString, MsgBoxStyle.Information, "SPECview 7.2")
+        ' A size mismatch gives a notice. A matrix larger than the buffers above does not fit them
+        ' and fails like a failed read.
+        If calcAMatrixSize <> read_size Then
+            MsgBox("? Size of A-Matrix in SC30T:" + calcAMatrixSize.ToString + "->" + read_size.ToString, MsgBoxStyle.Information, "SPECview 7.2")
         End If
-        ' On failure the previous matrix, axis, range and available flag are left in place.
-        If retFlag <> 1 Then
+        ' On failure the previous matrix, size, axis, range and available flag are left in place.
+        If retFlag <> 1 Or read_size > calcAMatrixSize Then
             MsgBox("Error in read A Matrix for SC30T:" + SafeNativeMethods.getSC30TErrors(retFlag), MsgBoxStyle.Information, "SPECview 7.2")
         Else
+            DS_Length = read_size
             startA_wave = A_startWave
             endA_wave = A_endWave
             AMatrix = AMatrixOutAlloc
