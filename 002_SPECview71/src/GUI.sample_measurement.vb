@@ -588,12 +588,12 @@ Partial Public Class GUI
 
             ' transmission calculation and new data series added to x-y-chart in next step
             transmission_absorbance_calculation(temp_reference_data_array, temp_data_buffer_minus_dark, spectrometer_instance.transmission_output_from_spectrometer, spectrometer_instance.absorbance_output_from_spectrometer)
-            If dividedView = True And isBASkit = True And Not temp_data_buffer_minus_dark_restructured Is Nothing Then
+            If dividedView = True And isBASkit = True And Not temp_data_buffer_minus_dark_restructured Is Nothing And Not spectrometer_instance.reference_output_from_spectrometer2 Is Nothing Then
 
 
                 Dim temp_reference_data_array2() As Double = {}
-                ' Called with the same argument as for the first channel.
-                temp_reference_data_array2 = GetReferenceMeas(spectrometer_instance)
+                ' The second channel is divided by its own reference, as in wavelength mode.
+                temp_reference_data_array2 = spectrometer_instance.reference_output_from_spectrometer2
 
                 ' transmission calculation and new data series added to x-y-chart in next step
                 transmission_absorbance_calculation(temp_reference_data_array2, temp_data_buffer_minus_dark_restructured, spectrometer_instance.transmission_output_from_spectrometer2, spectrometer_instance.absorbance_output_from_spectrometer2)
