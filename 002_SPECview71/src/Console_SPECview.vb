@@ -203,12 +203,13 @@ Public Class Console_SPECview
         'This sub function is a connect function with connects us to COM port and performs necessary action if connection is successful.
         'SYNTAX COM port CONNECTIVITY
 
-        'PREPARE COM PORT BEFORE CONNECTION
-        appending_user_port_settings()
-        'END PREPARE COM PORT BEFORE CONNECTION
-
         'CONNECT and SET UP THREAD
         Try
+            'PREPARE COM PORT BEFORE CONNECTION
+            ' A setting the port refuses (stop bits "None") throws ArgumentOutOfRangeException.
+            appending_user_port_settings()
+            'END PREPARE COM PORT BEFORE CONNECTION
+
             ' Open throws UnauthorizedAccessException when another process holds the port.
             ' bool_connection_success becomes True only if Open returns, and the reader thread is
             ' started only in that case.
@@ -234,6 +235,9 @@ Public Class Console_SPECview
             bool_connection_success = False
             'Catch IOException. (eg. if port is unplugged)
         Catch ex As System.IO.IOException
+            DisplayException("Console", ex)
+            bool_connection_success = False
+        Catch ex As System.ArgumentOutOfRangeException
             DisplayException("Console", ex)
             bool_connection_success = False
         End Try
@@ -272,12 +276,13 @@ Public Class Console_SPECview
 
         'SYNTAX to close COM port.
         Try
-            Port.Close()
-            Port.Dispose()
             bool_connection_close = True
             ' The flag lets receive_data's outer loop end. Abort also stops the thread while it is
-            ' sleeping.
+            ' sleeping. The reader has ended before the port it reads is closed.
             thread_com_read.Abort()
+            thread_com_read.Join()
+            Port.Close()
+            Port.Dispose()
         Catch ex As System.InvalidOperationException
             DisplayException("Console", ex)
         Catch exc As System.UnauthorizedAccessException
@@ -409,7 +414,7 @@ Public Class Console_SPECview
     End Sub
     Private Sub Wait_for_data(ByVal len As Int32)
         'This function waits for the data to are written regarding to the baud rate.
-        Dim duration_for_one_bit As Int32 = Convert.ToInt32(tb_data_bits.Text) + Convert.ToInt32(cmb_stop_bits.SelectedItem) + 1
+        Dim duration_for_one_bit As Double = Convert.ToInt32(tb_data_bits.Text) + Val(cmb_stop_bits.SelectedItem) + 1
         ' Sleep time is len × bits per character / baud × 1000 ms, where bits per character is
         ' data bits + stop bits + 1 start bit. Example: 8 data bits and 1 stop bit give 10 bits;
         ' 2048 characters at 115200 baud wait 2048 × 10 / 115200 × 1000 ≈ 178 ms. The "/" is
@@ -859,7 +864,7 @@ Public Class Console_SPECview
             Dim ADD_ENTRY As String = InputBox("Please enter the new item to be added to the menu. INFO: The value should be an integer.", "Add new entry") 'Obtain user input. 
             ' The entry is inserted before "Add" so that "Add" stays last. load_baudrate and
             ' load_block_delay rely on that.
-            cmb_block_delay.Items.Insert((cmb_block_delay.Items.Count - 1), ADD_ENTRY) 'Add user value. 
+            If Integer.TryParse(ADD_ENTRY, Nothing) Then cmb_block_delay.Items.Insert((cmb_block_delay.Items.Count - 1), ADD_ENTRY) 'Add user value (an integer only). 
             ' Clearing the selection means "Add" is not left selected, and choosing it again
             ' raises this event again.
             cmb_block_delay.SelectedIndex = -1
@@ -870,7 +875,7 @@ Public Class Console_SPECview
         'This sub function adds the user defined baudrate to the list when "Add" is selected. 
         If cmb_baud.SelectedItem = "Add" Then
             Dim ADD_ENTRY As String = InputBox("Please enter the new item to be added to the menu. INFO: The value should be an integer.", "Add new entry") 'Obtain user input. 
-            cmb_baud.Items.Insert((cmb_baud.Items.Count - 1), ADD_ENTRY) 'Add user value. 
+            If Integer.TryParse(ADD_ENTRY, Nothing) Then cmb_baud.Items.Insert((cmb_baud.Items.Count - 1), ADD_ENTRY) 'Add user value (an integer only). 
             cmb_baud.SelectedIndex = -1
         End If
     End Sub

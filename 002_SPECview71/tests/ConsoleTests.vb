@@ -16,12 +16,14 @@ Public Class ConsoleTests
     End Function
 
     ''' <summary>
-    ''' Opens the console from the main window's Tools menu; with a port, scans and connects to it.
+    ''' Opens the console from the main window's Tools menu; with a port, scans and connects to it with
+    ''' the stop bits given.
     ''' </summary>
-    Private Shared Sub OpenConsole(Optional ByVal port As String = Nothing)
+    Private Shared Sub OpenConsole(Optional ByVal port As String = Nothing, Optional ByVal stop_bits As String = "1")
         Ui.Run(Sub()
                    Ui.MainForm.tbar_console.PerformClick()
                    If port Is Nothing Then Return
+                   Con.cmb_stop_bits.SelectedItem = stop_bits
                    Con.bt_Scan.PerformClick()
                    Con.cmb_ports.SelectedItem = port
                    Con.bt_connect.PerformClick()
@@ -130,6 +132,29 @@ Public Class ConsoleTests
         Finally
             CloseConsole()
             IO.File.Delete(file)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SettingsThePortCannotTakeAreRefused()
+        Devices.Start("sdcm3", "67123456", 90)
+        SyncLock Ui.Shown : Ui.Shown.Clear() : End SyncLock
+        Try
+            OpenConsole("/dev/ttyUSB90", "None")
+            Assert.False(Ui.Run(Function() Con.bt_disconnect.Enabled))
+            Assert.Contains(Ui.Shown, Function(s) s.Contains("Module: Console"))
+            ' an added block delay or baud rate is an integer; a cancelled or other entry adds nothing
+            Dim count = Ui.Run(Function() Con.cmb_block_delay.Items.Count + Con.cmb_baud.Items.Count)
+            For Each entry In {"", "fast"}
+                Ui.TypeIn(entry)
+                Ui.Run(Sub() Con.cmb_block_delay.SelectedItem = "Add")
+                Ui.TypeIn(entry)
+                Ui.Run(Sub() Con.cmb_baud.SelectedItem = "Add")
+            Next
+            Assert.Equal(count, Ui.Run(Function() Con.cmb_block_delay.Items.Count + Con.cmb_baud.Items.Count))
+        Finally
+            CloseConsole()
+            Devices.StopAll()
         End Try
     End Sub
 
@@ -270,7 +295,7 @@ Public Class ConsoleTests
         IO.File.WriteAllText(file, "*para:pixel?" & vbCr)
         Devices.Start("sdcm3", "67123456", 90)
         Try
-            OpenConsole("/dev/ttyUSB90")
+            OpenConsole("/dev/ttyUSB90", "1.5")
             Ui.AnswerFile(file)
             Ui.Run(Sub() Con.bt_send_file.PerformClick())
             WaitForReply()
