@@ -297,6 +297,48 @@ Public Class CalculationTests
     End Sub
 
     <Fact>
+    Public Sub Sc30ExpandsEachMatrixRowToFourPixelsUpToTheLast()
+        ' a unit matrix leaves a flat spectrum as it is, over all 4 * 3 pixels
+        Dim unit(2, 2) As Double
+        For i = 0 To 2 : unit(i, i) = 1 : Next
+        Dim corrected As Double() = special_function.sc30_calculation(Enumerable.Repeat(5.0, 12).ToArray(), unit, 1, 0, 1)
+        Assert.Equal(Enumerable.Repeat(5.0, 12), corrected.Select(Function(v) Math.Round(v, 6)))
+    End Sub
+
+    <Fact>
+    Public Sub SavitzkyGolayFilterKeepsEachValueAtItsWindowCentre()
+        Dim x = Enumerable.Range(0, 12).Select(Function(i) CDbl(i)).ToArray()
+        For Each w In {3, 5}
+            Dim outX() As Double = Nothing, outY() As Double = Nothing
+            special_function.SavitzkyGolayFilter(x, x.Select(Function(v) v * v).ToArray(), w, 2, outX, outY)
+            ' a parabola is fitted exactly: each value is the one at its window's centre, beside that x
+            Dim centres = Enumerable.Range(w \ 2, 12 - w).Select(Function(i) CDbl(i)).ToArray()
+            Assert.Equal(centres.Select(Function(v) v * v), outY.Select(Function(v) Math.Round(v, 6)))
+            Assert.Equal(centres, outX)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub SavitzkyGolayDialogStaysOpenAfterAnEvenWindow()
+        Dim afterEven As DialogResult
+        Ui.Once("SavitzkyGolay", Sub(f)
+                                     Dim d = CType(f, SavitzkyGolay)
+                                     d.windowSizeSGTextBox1.Text = "4"
+                                     d.SG_ok_Button.PerformClick()
+                                     afterEven = d.DialogResult
+                                     d.windowSizeSGTextBox1.Text = "31"
+                                     d.SG_ok_Button.PerformClick()
+                                 End Sub)
+        Try
+            Ui.Run(Sub() Ui.MainForm.SavitzkyGolayToolStripMenuItem.PerformClick())
+            Assert.Equal(DialogResult.None, afterEven)
+            Assert.Equal(31, savitzkyGolay_size)
+        Finally
+            savitzkyGolay_size = 33
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Sc30CannotBeSwitchedOnWithoutADataset()
         Device.Ensure()
         SyncLock Ui.Shown : Ui.Shown.Clear() : End SyncLock

@@ -209,6 +209,18 @@ Public Class MeasurementTests
                                               Click(Ui.MainForm.tbar_reference)
                                               Click(Ui.MainForm.tbar_sample)
                                               Assert.True(Points(Columns().Last()).Length > 0)
+                                              ' divided, on pixels: each pass's sample against its own reference
+                                              Click(Ui.MainForm.tbar_pix)
+                                              Click(Ui.MainForm.SplitGraphToolStripButton)
+                                              Try
+                                                  Click(Ui.MainForm.tbar_dark)
+                                                  Click(Ui.MainForm.tbar_reference)
+                                                  Click(Ui.MainForm.tbar_sample)
+                                                  Assert.InRange(dev.transmission_output_from_spectrometer2.Skip(70).Average(), 95.0, 105.0)
+                                              Finally
+                                                  Click(Ui.MainForm.View2ToolStripMenuItem)
+                                                  Click(Ui.MainForm.tbar_wavelength)
+                                              End Try
                                           End Sub)
     End Sub
 
