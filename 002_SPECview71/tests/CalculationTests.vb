@@ -356,10 +356,7 @@ Public Class CalculationTests
         Dim comment = ("UV/VIS-SYSTEM*Factor:0.65*COL:1__ROW:0__67123457;4_***_***SIMULATED__********SDCM_VIS16*" &
             "Sectio:08*NumberOfSubpixels:10_*minWavelength:350_*maxWavelength:1050*SC30_Staerke:0.08_SC30_Konvergenz:1.5_*" &
             "SC30_Fuss:3__SC30minWavelength:330_*SC30maxWavelength:1080*SpectrometerType:T*").PadRight(1024, "*"c)
-        IO.File.WriteAllLines("/tmp/spectrometer90.state", {"comment=" & comment}.Concat(Enumerable.Range(0, 8).Select(Function(i) "sc30_" & i & "=" & data.Substring(1024 * i, Math.Min(1024, data.Length - 1024 * i)))))
-        Using p = Process.Start(New ProcessStartInfo("bash", IO.Path.Combine(Devices.Root, "stubs", "devices.sh") & " start sdcm2 67123457 90") With {.UseShellExecute = False})
-            p.WaitForExit()
-        End Using
+        Devices.Start("sdcm2", "67123457", 90, {"comment=" & comment}.Concat(Enumerable.Range(0, 8).Select(Function(i) "sc30_" & i & "=" & data.Substring(1024 * i, Math.Min(1024, data.Length - 1024 * i)))).ToArray())
         Try
             Devices.Connect()
             Dim common = Function() Ui.MainForm.instance_common_spectrometer
